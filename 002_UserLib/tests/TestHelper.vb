@@ -1,0 +1,24 @@
+Imports System.Reflection
+
+''' <summary>
+''' Reaches the forms' private handlers and fields, as their events and the designer do.
+''' </summary>
+Friend Module TestHelper
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    ''' <summary>Calls the private method of that name whose parameter count fits.</summary>
+    Public Function Invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        For Each m As MethodInfo In target.GetType().GetMethods(Flags)
+            If m.Name = name AndAlso m.GetParameters().Length = args.Length Then Return m.Invoke(target, args)
+        Next
+        Throw New MissingMethodException(target.GetType().Name, name)
+    End Function
+
+    Public Function GetField(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, Flags).GetValue(target)
+    End Function
+
+    Public Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        target.GetType().GetField(name, Flags).SetValue(target, value)
+    End Sub
+End Module
