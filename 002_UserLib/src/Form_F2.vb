@@ -146,6 +146,43 @@ Partial Public Class Form_F2
         End If
 
     End Sub
+    Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        Txt_BeforeName.Text = _wName
+        ' The height is fixed; the width runs from the design width up to a form width of _MaxWidth.
+        _MinClientWidth = Me.ClientSize.Width
+        _MaxClientWidth = _MaxWidth - (Me.Width - Me.ClientSize.Width)
+        _FixClientHeight = Me.ClientSize.Height
+        _MinClientSize = New Size(_MinClientWidth, _FixClientHeight)
+        _MaxClientSize = New Size(_MaxClientWidth, _FixClientHeight)
+        Me_Resize(Me, e)
+        AddHandler Me.Resize, AddressOf Me_Resize
+
+        ' Setting the name through TextChanged widens the box to fit it.
+        AddHandler Txt_AfterName.TextChanged, AddressOf Txt_AfterName_TextChanged
+        Txt_AfterName.Text = _wName
+        Txt_AfterName.SelectAll()
+
+        If _ClipboardMonitor = True Then
+            AddHandler Me.Activated, AddressOf Me_Activated
+            AddHandler Me.Deactivate, AddressOf Me_Deactivate
+            AddHandler Me.ResizeBegin, AddressOf Me_ResizeBegin
+            AddHandler Me.FormClosed, AddressOf Me_FormClosed
+            AddHandler ClipboardCheckTimer.Tick, AddressOf ClipboardCheckTimer_Tick
+            AddHandler AreaCheckTimer.Tick, AddressOf AreaCheckTimer_Tick
+        End If
+        Btn_Clip_Control()
+
+    End Sub
+    Private Sub Me_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        Dim FrameWidth As Integer = Me.Width - Me.ClientSize.Width
+        Dim FrameHeight As Integer = Me.Height - Me.ClientSize.Height
+        Me.MinimumSize = New Size(_MinClientSize.Width + FrameWidth, _MinClientSize.Height + FrameHeight)
+        Me.MaximumSize = New Size(_MaxClientSize.Width + FrameWidth, _MaxClientSize.Height + FrameHeight)
+        _Me_Rect = Me.ClientRectangle
+
+    End Sub
     Private Sub ClipboardCheckTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Btn_Clip_Control()

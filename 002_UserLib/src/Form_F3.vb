@@ -31,6 +31,31 @@ Partial Public Class Form_F3
 
   End Sub
 
+  Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    Lbl_FileName.Text = _Fname
+    ' -1 (several items) checks all three boxes; the first change then clears them.
+    Chk_R.Checked = CBool(_Fattr And IO.FileAttributes.ReadOnly)
+    Chk_H.Checked = CBool(_Fattr And IO.FileAttributes.Hidden)
+    Chk_S.Checked = CBool(_Fattr And IO.FileAttributes.System)
+    _BeforeAttributes = If(_Fattr = -1, -1, _Fattr And 7)
+    Btn_Ok.Visible = False
+    AddHandler Chk_R.CheckedChanged, AddressOf Chk_RHS_CheckedChanged
+    AddHandler Chk_H.CheckedChanged, AddressOf Chk_RHS_CheckedChanged
+    AddHandler Chk_S.CheckedChanged, AddressOf Chk_RHS_CheckedChanged
+
+    ' The height is fixed; the width runs from the design width to the screen width.
+    _MinClientWidth = Me.ClientSize.Width
+    _MaxClientWidth = Screen.GetWorkingArea(Me).Width
+    _FixClientHeight = Me.ClientSize.Height
+    _MinClientSize = New Size(_MinClientWidth, _FixClientHeight)
+    _MaxClientSize = New Size(_MaxClientWidth, _FixClientHeight)
+    Me_Resize(Me, e)
+    AddHandler Me.Resize, AddressOf Me_Resize
+    Me.Opacity = 1
+
+  End Sub
+
   Private Sub Me_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
     ' Setting Size below raises Resize again; this flag stops that nested call.
     If _FormResizeFlag = True Then Exit Sub

@@ -14,6 +14,12 @@ Partial Public Class Form_Main
 	'================================================================================
 	' 定数
 	'================================================================================
+	''' <summary> ListView表示モード（_Lsv_DisplayMode の値） </summary>
+	Private Enum _DisplayMode As Integer
+		Origin
+		Smart
+		Path
+	End Enum
 
 #End Region
 

@@ -13,7 +13,7 @@ Partial Public Class Form_Main
         If Not IO.File.Exists(_ini_File) Then
             _OpenDirectory = My.Application.Info.DirectoryPath
             Dim oMsg As New MessageBoxEx
-            Dim DR As DialogResult = oMsg.Dialog(Me, "設定ファイルが見つかりません。" & vbCr & vbCr _
+            Dim DR As Integer = oMsg.Dialog(Me, "設定ファイルが見つかりません。" & vbCr & vbCr _
                     & "設定ファイルを使用しますか？", _Msg_Cap, _
                 MessageBoxEx.Buttons.CenterYesNo, MessageBoxIcon.Warning, _
                 MessageBoxDefaultButton.Button1, MessageBoxEx.Align.Left, _MessageBoxSound)
