@@ -507,6 +507,7 @@ Partial Public Class Form_Main
                     lsv.Items(index).SubItems(1).Text = Path.GetFileName(dest)
                     lsv.Items(index).SubItems(2).Text = Path.GetExtension(dest)
                     lsv.EndUpdate()
+                    Result = 0
                     Exit Do
 
                 Catch ex As Exception

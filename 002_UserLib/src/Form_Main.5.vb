@@ -389,7 +389,7 @@ NX2:      If ChcKerr Then Exit For
       ListView.BeginUpdate()
       ListView.SelectedItems.Clear()
       Dim fp As String
-      For Each LsvItm As ListViewItem In ListView.Items
+      For Each LsvItm As ListViewItem In ListView.Items.Cast(Of ListViewItem).ToArray
         fp = LsvItm.SubItems(0).Text                          'ファイルパス
         ' Items whose path is gone are removed. The rest get their background reset and their
         ' attribute colour read again.
@@ -439,7 +439,7 @@ NX2:      If ChcKerr Then Exit For
         End Try
         .BeginUpdate()
         If state Then                                       '結果のみの場合
-          For Each item As ListViewItem In .Items                'Removeを使用する場合の事故対策として、こちらを採用
+          For Each item As ListViewItem In .Items.Cast(Of ListViewItem).ToArray                'Removeを使用する場合の事故対策として、こちらを採用
             Bcolor = item.SubItems(1).BackColor
             ' Only items with a result background (success or undo) count as results to remove.
             If (Bcolor = _BackColorSuccess OrElse Bcolor = _BackColorUndo) Then item.Remove()
@@ -519,7 +519,7 @@ NX2:      If ChcKerr Then Exit For
     Private Sub ShowOnlyResults()
       ListView.BeginUpdate()
       Dim RmCnt As Integer
-      For Each Lsv As ListViewItem In ListView.Items          'Removeを使用する場合も削除行の上 / 下消失対策として、こちらを採用
+      For Each Lsv As ListViewItem In ListView.Items.Cast(Of ListViewItem).ToArray          'Removeを使用する場合も削除行の上 / 下消失対策として、こちらを採用
         ' A window-colour background on the name cell marks an unprocessed item.
         If Lsv.SubItems(1).BackColor = SystemColors.Window Then Lsv.Remove() : RmCnt += 1  '白色（未処理）のアイテムをListから削除
       Next
