@@ -13,12 +13,14 @@ Partial Public Class Form_Main
         If Not IO.File.Exists(_ini_File) Then
             _OpenDirectory = My.Application.Info.DirectoryPath
             Dim oMsg As New MessageBoxEx
-            Dim DR As DialogResult = oMsg.Dialog(Me, "設定ファイルが見つかりません。" & vbCr & vbCr _
+            Dim DR As Integer = oMsg.Dialog(Me, "設定ファイルが見つかりません。" & vbCr & vbCr _
                     & "設定ファイルを使用しますか？", _Msg_Cap, _
                 MessageBoxEx.Buttons.CenterYesNo, MessageBoxIcon.Warning, _
                 MessageBoxDefaultButton.Button1, MessageBoxEx.Align.Left, _MessageBoxSound)
             If DR = Windows.Forms.DialogResult.Yes Then
                 StripMenu_ToolTip.Checked = True
+                ' Its CheckedChanged handler is attached only at the end of Me_Load, so it is run here.
+                StripMenu_ToolTip_CheckedChanged(StripMenu_ToolTip, EventArgs.Empty)
                 StripMenu_LogWrite.Checked = True
                 StripMenu_IniSave.Checked = True
             End If
