@@ -782,6 +782,43 @@ Public Class CheckBoxSL
         _RegionPath = Nothing
     End Sub
 
+    ''' <summary>
+    ''' マーク（Standard はフォーカス枠）と余白と文字列の幅、Padding から AutoSize 時のサイズを求めて設定する
+    ''' 高さは MinimumHeight を下回らない
+    ''' </summary>
+    Private Sub SetAutoSize()
+        Dim g As Graphics = Me.CreateGraphics
+        Dim TextSize As Size = Size.Ceiling(g.MeasureString(_DrawText, Me.Font))
+        g.Dispose()
+        Dim MarkBoxSize As Integer = _Draw_MarkBoxSize
+        If _FlatStyle = Windows.Forms.FlatStyle.Standard Then MarkBoxSize = _DrawFocusBoxSize
+        '文字列が無い時はマークだけの幅にする
+        If TextSize.Width > 0 Then TextSize.Width += _Mark_Text_Margin
+        _PushAutoSize = New Size(MarkBoxSize + TextSize.Width + _Padding.Horizontal, Math.Max(MarkBoxSize, TextSize.Height) + _Padding.Vertical)
+        If _PushAutoSize.Height < _MinimumHeight Then _PushAutoSize.Height = _MinimumHeight
+
+        ' OnResize takes the cleared flag back. If the size is unchanged it stays False and the
+        ' caller lays out the text itself.
+        _onResize = False
+        Me.Size = _PushAutoSize
+    End Sub
+
+    ''' <summary>
+    ''' Padding の内側からマークの列を除いた範囲を文字列の描画範囲とし、縦位置を補正する
+    ''' </summary>
+    Private Sub SetTextRectangle()
+        Dim MarkColumnWidth As Integer = _Draw_MarkBoxSize + _Mark_Text_Margin
+        If _FlatStyle = Windows.Forms.FlatStyle.Standard Then MarkColumnWidth = _DrawFocusBoxSize + _FocusText_Margin
+        If _CheckAlign = Alignment.Center Then MarkColumnWidth = 0
+        _DrawTextRectangle = New Rectangle(_Padding.Left, _Padding.Top, Me.Width - _Padding.Horizontal - MarkColumnWidth, Me.Height - _Padding.Vertical)
+        ' The mark is on the left for CheckAlign Left, or Right under right-to-left (as OnPaint
+        ' swaps them), and the text then starts after its column.
+        If (_CheckAlign = Alignment.Left) <> (Me.RightToLeft = Windows.Forms.RightToLeft.Yes) Then _DrawTextRectangle.X += MarkColumnWidth
+        If _DrawTextRectangle.Width > 0 AndAlso _DrawTextRectangle.Height > 0 Then GetAutoVerticalAdjust()
+        _DrawTextRectangle.Y += _AutoVerticalAdjust
+        _DrawTextRectangleF = _DrawTextRectangle
+    End Sub
+
     Private Sub GetAutoVerticalAdjust()
         If _DrawText.Length > 0 Then
             Dim TextImageWidth As Integer = _DrawTextRectangle.Width

@@ -242,6 +242,33 @@ Imports System.Windows.Forms
     End Function
 
     ''' <summary>
+    ''' キャプションのラベルを文字の上端が 0 になる位置（RightToLeft 時は右側）に置き、枠線の座標と
+    ''' ラベルの文字部分の矩形を求めます。上辺の線は文字の高さの中央を通り、ラベルの位置から
+    ''' BorderEraseWidth の幅だけ途切れます。キャプションが無い時は外周の 2 ドットに描きます。
+    ''' </summary>
+    Private Sub SetDrawPoint()
+        Dim w As Integer = Width
+        Dim h As Integer = Height
+        Label.Size = Label.PreferredSize
+        Dim fh As Integer = GetFontHeight()
+        Dim sm As Integer = GetSideMargin()
+        Dim y As Integer = fh \ 2
+        If _DrawText.Length = 0 Then y = 0
+        If RightToLeft = Windows.Forms.RightToLeft.Yes Then
+            Label.Location = New Point(w - 8 - Label.Width, -GetTopMargin())
+            _LabelRectangle = New Rectangle(Label.Left + sm, 0, Label.Width - sm, fh)
+        Else
+            Label.Location = New Point(8, -GetTopMargin())
+            _LabelRectangle = New Rectangle(8, 0, Label.Width - sm, fh)
+        End If
+        Dim x0 As Integer = Label.Left
+        Dim x1 As Integer = Label.Left + _BorderEraseWidth
+        If RightToLeft = Windows.Forms.RightToLeft.Yes Then x0 = Label.Right - _BorderEraseWidth : x1 = Label.Right
+        _pt_DarkLine = New Point() {New Point(x1, y), New Point(w - 2, y), New Point(w - 2, h - 2), New Point(0, h - 2), New Point(0, y), New Point(x0, y)}
+        _pt_LightLine = New Point() {New Point(x1, y + 1), New Point(w - 1, y + 1), New Point(w - 1, h - 1), New Point(1, h - 1), New Point(1, y + 1), New Point(x0, y + 1)}
+    End Sub
+
+    ''' <summary>
     ''' Turns CRLF and lone CR into CRLF and drops trailing whitespace, e.g. "A\r\rB \r\n" becomes
     ''' "A\r\n\r\nB". Only the label gets this text; Text keeps the original.
     ''' </summary>

@@ -626,6 +626,43 @@ Public Class LabelSL
     End Sub
 
     ''' <summary>
+    ''' 描画文字列の大きさに Padding を加えた AutoSize 時のサイズを求め、コントロールをその大きさにします。
+    ''' </summary>
+    ''' <remarks>state が False の時は文字列を測り直さず、前回の大きさ (_BaseAutoSize) を使います。</remarks>
+    Private Sub SetAutoSize(ByVal state As Boolean)
+        If state Then
+            Dim g As Graphics = Me.CreateGraphics()
+            Me._BaseAutoSize = Size.Ceiling(g.MeasureString(Me._DrawText, Me.Font))
+            g.Dispose()
+        End If
+        Me._PushAutoSize = New Size(Me._BaseAutoSize.Width + Me._Padding.Horizontal, Me._BaseAutoSize.Height + Me._Padding.Vertical)
+        If Me._FixHeight > 0 Then
+            Me._PushAutoSize.Height = Me._FixHeight
+        End If
+        ' OnResize consumes the cleared flag. If the size does not change it stays false, and the
+        ' caller does the layout.
+        Me._onResize = False
+        Me.Size = Me._PushAutoSize
+    End Sub
+
+    ''' <summary>
+    ''' Padding の内側を描画文字列の範囲とし、縦位置の補正と AutoTrim のトリムを反映します。
+    ''' </summary>
+    ''' <remarks>state が False の時は縦位置の補正値を求め直しません。</remarks>
+    Private Sub SetTextRectangle(ByVal state As Boolean)
+        Me._DrawTextRectangle = New Rectangle(Me._Padding.Left, Me._Padding.Top, Me.Width - Me._Padding.Horizontal, Me.Height - Me._Padding.Vertical)
+        If state Then
+            Me.GetAutoVerticalAdjust(Me._DrawTextRectangle.Width, Me._DrawTextRectangle.Height)
+        End If
+        Me._Trim = New Trim()
+        If Me._AutoTrim Then
+            Me.GetAutoTrim(Me._DrawTextRectangle.Width, Me._DrawTextRectangle.Height)
+        End If
+        Me._DrawTextRectangle.Offset(-Me._Trim.Shift, Me._AutoVerticalAdjust)
+        Me._DrawTextRectangleF = Me._DrawTextRectangle
+    End Sub
+
+    ''' <summary>
     ''' 描画文字列の縦方向の位置補正値を求めます。
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
