@@ -12,7 +12,6 @@ Partial Public Class Form_Main
 
 #Region "定　数　定　義"
 
-    Private Const _Msg_Ioe As String = "別のプロセスで使用されているため、プロセスはファイルにアクセスできません。" & vbCr & vbCr
 
 #End Region '定　数　定　義
 

@@ -626,7 +626,7 @@ Partial Public Class Form_Main
     '========================================================================================
 
     '----------------------------------------------------------------------------------------------
-    Private Sub DelaySettingTimer_Tick(sender As Object, e As System.EventArgs)
+    Private Sub DelaySettingTimer_Tick(sender As Object, e As System.EventArgs) Handles DelaySettingTimer.Tick
 
         DelaySettingTimer.Stop()
         'コントロール表示用グレーを解除
@@ -652,7 +652,7 @@ Partial Public Class Form_Main
 
     '----------------------------------------------------------------------------------------------
     '日時変更ログを更新
-    Private Sub Me_Deactivate(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Me_Deactivate(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Deactivate
         ' The date change log is written when the form loses focus, and only if a value has
         ' changed.
         If _DateTimeValueChangeFlag Then
@@ -663,7 +663,7 @@ Partial Public Class Form_Main
 
     '----------------------------------------------------------------------------------------------
     'フォーム読み込み
-    Private Sub Me_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Me_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Me.SuspendLayout()
 
         Me.Text = _App_Name
@@ -817,7 +817,7 @@ Partial Public Class Form_Main
 
     '----------------------------------------------------------------------------------------------
     'フォーム表示
-    Private Sub Me_Shown(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Me_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         ' This is declared at method scope, so it counts empty lines from 0 for this single pass.
         Dim cnt As Integer
 
@@ -891,7 +891,7 @@ Partial Public Class Form_Main
 
     '----------------------------------------------------------------------------------------------
     'フォーム終了
-    Private Sub Me_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+    Private Sub Me_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         ' Settings are saved before the fade so the form is still intact.
         iniSave()
 
@@ -909,7 +909,7 @@ Partial Public Class Form_Main
 
     '----------------------------------------------------------------------------------------------
     'システムカラー変更
-    Private Sub Me_SystemColorsChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Me_SystemColorsChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.SystemColorsChanged
         Dim ScrollBarWidth As Integer
 
         ScrollBarWidth = SystemInformation.VerticalScrollBarWidth
@@ -948,9 +948,59 @@ Partial Public Class Form_Main
     '============================================================================
     'Resizeイベントの削除
     '============================================================================
-    Private Sub Me_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Me_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' While the border is being dragged, Me_Resize does not run on each step.
         RemoveHandler Me.Resize, AddressOf Me_Resize
+    End Sub
+
+    Private Sub Me_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Me.WindowState = FormWindowState.Minimized Then
+            _WindowMinimized = True
+            ' The form is hidden while minimized; on restore the timer fades it back in after 100
+            ' ms.
+            Me.Opacity = 0
+            Exit Sub
+        ElseIf _WindowMinimized Then
+            _WindowMinimized = False
+            _onDelaySetting = True
+            DelaySettingTimer.Interval = 100
+            DelaySettingTimer.Start()
+            Exit Sub
+        End If
+
+        If Me.WindowState = FormWindowState.Maximized Then
+            _WindowMaximized = True
+            Lsv_DisplayMode_Control(True)
+            Exit Sub
+        ElseIf _WindowMaximized Then
+            _WindowMaximized = False
+            Lsv_DisplayMode_Control(True)
+            Exit Sub
+        End If
+
+        Dim FrameWidth As Integer = SystemInformation.FrameBorderSize.Width * 2
+        Dim FrameTitle As Integer = SystemInformation.CaptionHeight + FrameWidth
+        Dim MinWidth As Integer = _MinClientSize.Width + FrameWidth
+        Dim MinHeight As Integer = _MinClientSize.Height + FrameTitle
+
+        If Me.Size = Me.MinimumSize Then
+            If (MinWidth < MinimumSize.Width) OrElse (MinHeight < MinimumSize.Height) Then
+                ' Detached while Size is set here, so this change does not re-enter Me_Resize.
+                RemoveHandler Me.Resize, AddressOf Me_Resize
+                Me.MinimumSize = New Size(MinWidth, MinHeight)
+                Me.Size = Me.MinimumSize
+                AddHandler Me.Resize, AddressOf Me_Resize
+            End If
+        ElseIf (MinWidth <> MinimumSize.Width) OrElse (MinHeight <> MinimumSize.Height) Then
+            Me.MinimumSize = New Size(MinWidth, MinHeight)
+        End If
+
+        Lsv_DisplayMode_Control(True)
+    End Sub
+
+    Private Sub Me_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+        Lsv_DisplayMode_Control(True)
+        AddHandler Me.Resize, AddressOf Me_Resize
     End Sub
 
 #End Region

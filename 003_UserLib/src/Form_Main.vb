@@ -137,6 +137,12 @@ Partial Public Class Form_Main
     Private _Err_File As String                 ' Error用ログ
 
     '---------------------------------------------------<出力関連>
+    Private Enum EnumJobMode
+        None
+        Rep
+        [Set]
+        Cls
+    End Enum
     Private _JobMode As Integer                 ' 0=Drag, 1=Rep, 2=Set, 3=Cls
     ''' <summary>
     ''' This array is Nothing until first assigned, so reading its Length before a drop or open has
