@@ -120,21 +120,25 @@ Partial Public Class Form_Main
     Private _OS_Type As Boolean
 
     '---------------------------------------------------<ツールチップテキスト配列>
-    Private _ToolTip_Text As String(,)
+    Private _ToolTip_Text As String(,) = { _
+        {"ファイル", "フォルダ", "フォルダ"}, _
+        {"Single mode", "SubFolder mode", "Tree mode"}, _
+        {"File mode", "Folder mode", "All mode"}, _
+        {"Ignore mode", "Check mode", ""}}
 
     '---------------------------------------------------<選択可能Datetime値>
-    Private _DateTimeMinDate As DateTime        ' 更新日、空の場合は取得時にセット
-    Private _DateTimeMaxDate As DateTime        ' 作成日
+    Private _DateTimeMinDate As DateTime = DateTimePicker.MinimumDateTime        ' 更新日、空の場合は取得時にセット
+    Private _DateTimeMaxDate As DateTime = DateTimePicker.MaximumDateTime        ' 作成日
 
     '---------------------------------------------------<入力関連>
-    Private _FilePath As String                 ' コマンドライン引数
-    Private _App_Name As String                 ' ショートカットキー用
-    Private _ini_File As String                 ' 設定ファイル(INI)
-    Private _Log_File As String                 ' ログファイル(LOG)
-    Private _TempFile As String                 ' ファイル編集用 / AltKeyUp時削除
-    Private _WorkFile As String                 ' ファイル更新用 / アプリ終了時削除
-    Private _UndoFile As String                 ' ファイル更新用 / Undo用
-    Private _Err_File As String                 ' Error用ログ
+    Private _FilePath As String = My.Application.Info.DirectoryPath                 ' コマンドライン引数
+    Private _App_Name As String = My.Application.Info.AssemblyName                 ' ショートカットキー用
+    Private _ini_File As String = Path.Combine(_FilePath, _App_Name & ".ini")                 ' 設定ファイル(INI)
+    Private _Log_File As String = Path.Combine(_FilePath, _App_Name & ".log")                 ' ログファイル(LOG)
+    Private _TempFile As String = Path.Combine(_FilePath, _App_Name & ".tmp")                 ' ファイル編集用 / AltKeyUp時削除
+    Private _WorkFile As String = Path.Combine(_FilePath, _App_Name & ".$$$")                 ' ファイル更新用 / アプリ終了時削除
+    Private _UndoFile As String = Path.Combine(_FilePath, _App_Name & ".Undo")                 ' ファイル更新用 / Undo用
+    Private _Err_File As String = Path.Combine(_FilePath, _App_Name & "_Error.log")                 ' Error用ログ
 
     '---------------------------------------------------<出力関連>
     Private Enum EnumJobMode
@@ -164,30 +168,29 @@ Partial Public Class Form_Main
     Private _WindowMaximized As Boolean         ' Window Maximize Flag
 
     '---------------------------------------------------<ファイル属性変更用>
-    Private _AttrType As Integer()              ' Attr_H, Attr_S, Attr_R
+    Private _AttrType As Integer() = New Integer(2) {}              ' Attr_H, Attr_S, Attr_R
 
     '---------------------------------------------------<Menu>
     Private _OpenDirectory As String            ' Menu_Open Click
     Private _OfdAutoUpgrade As Boolean          ' Menu_AutoUpgradeOpenDirectory Click
 
     ''' <summary>
-    ''' Like every field here, these start at False, 0 or Nothing until assigned. A read made before
-    ''' the settings are loaded sees each feature off and each size or count as zero.
+    ''' Settings without an initializer start as False, 0 or Nothing until iniLoad reads them.
     ''' </summary>
     Private _MessageBoxSound As Boolean         ' MessageBox Display Sound
     Private _IniSave As Boolean                 ' Save at Quit
     Private _LogFileWriting As Boolean          ' LogFile Writing
-    Private _LogFileMaxSize As Integer          ' LogFile 上限Size
-    Private _LogFileLeaveCount As Integer       ' LogFile 残存Count
+    Private _LogFileMaxSize As Integer = 16384          ' LogFile 上限Size
+    Private _LogFileLeaveCount As Integer = 3       ' LogFile 残存Count
     Private _ClipboardMonitor As Boolean        ' Data Handling(Copy or Move)
 
     Private _UseGridLines As Boolean            ' Control Style、setting
     Private _UseCtrlUpDown As Boolean           ' Control Style、setting
     Private _UseHideSelection As Boolean        ' Control Style
-    Private _UseEmphasisColor As Integer        ' Control Style
+    Private _UseEmphasisColor As Integer = 2        ' Control Style
 
-    Private _DropDelay As Integer               ' DropDelayTime(msec)
-    Private _FontSizeMpf As Single              ' FontSize Multiplyfactor
+    Private _DropDelay As Integer = 250               ' DropDelayTime(msec)
+    Private _FontSizeMpf As Single = Me.CreateGraphics.DpiX / 96              ' FontSize Multiplyfactor
 
     Private _MinClientSize As Size              ' Form Min Size
     Private _StartWindow_Width As Integer       ' 初期表示幅
@@ -205,22 +208,22 @@ Partial Public Class Form_Main
     Private _BeforeScrollBarWidth As Integer    ' Flicker workaround
 
     '---------------------------------------------------<タブレット向けWorkaround>
-    Private _DoubleBuffering As Boolean         ' ListView DoubleBuffering Flag, Branch target
+    Private _DoubleBuffering As Boolean = True         ' ListView DoubleBuffering Flag, Branch target
 
     '---------------------------------------------------<ListView>
-    Private _List_RegistLimit As Integer        ' アイテム登録上限
+    Private _List_RegistLimit As Integer = 10000        ' アイテム登録上限
     Private _List_AttrType As Integer           ' ListView DisplayMode
     Private _List_TreeMode As Integer
     Private _List_FileMode As Integer           ' File Mode = 1, Dir Mode = 0
-    Private _List_ChckMode As Integer           ' Checkbox = 5, Attribute = 13-17
+    Private _List_ChckMode As Integer = 1           ' Checkbox = 5, Attribute = 13-17
 
     '---------------------------------------------------<変更履歴>
-    Private _DateTimeChangeLog As DataTable     ' Adjustmode用、Cmb_DateTimePicker用
-    Private _DateTimeChangeLogMaxCount As Integer
+    Private _DateTimeChangeLog As DataTable = New DataTable     ' Adjustmode用、Cmb_DateTimePicker用
+    Private _DateTimeChangeLogMaxCount As Integer = 20
     Private _DateTimeValueChangeFlag As Boolean ' Datetime値を更新した
 
     '---------------------------------------------------<Adjust Mode Change Field>
-    Private _M_Adjust_Time As String            ' Adjust_Mode開始時間
+    Private _M_Adjust_Time As String = "+9:00"            ' Adjust_Mode開始時間
     Private _M_Adjust_D_Mode As Integer         ' Date Adjustmode
     Private _M_Adjust_T_Mode As Integer         ' Time Adjustmode
     Private _M_Adjust_DValue As Integer         ' Date Adjustvalue
@@ -231,32 +234,32 @@ Partial Public Class Form_Main
     ''' A Single, so a fractional time difference can be held; copying it into an Integer would
     ''' round it.
     ''' </summary>
-    Private _M_Adjust_MValue As Single          ' 時差
+    Private _M_Adjust_MValue As Single = 1.5          ' 時差
 
     '---------------------------------------------------<Adjust Mode Change Field>
     Private _Adjust_Time As Integer             ' Adjust_Mode開始時間
-    Private _Adjust_Name(,) As String           ' 0-19
-    Private _Adjust_MpfValue() As Integer       ' 0-19
+    Private _Adjust_Name(,) As String = {{"日", "月"}, {"秒", "分"}}           ' 0-19
+    Private _Adjust_MpfValue() As Integer = {150, 100, 125, 150, 175, 200}       ' 0-19
     Private _Adjust_D_Mode As Integer           ' Date Adjustmode
     Private _Adjust_T_Mode As Integer           ' Time Adjustmode
     Private _Adjust_LCheck As Boolean           ' Menu_UTC_0.Checked
     ''' <summary>
     ''' Same Single type as _M_Adjust_MValue, so the value can pass between the two without loss.
     ''' </summary>
-    Private _Adjust_MValue As Single            ' 時差
+    Private _Adjust_MValue As Single = 1.5            ' 時差
 
     '---------------------------------------------------<Label Init Value(font)>
-    Private _Lbl_FontName() As String           ' Label / Setting
+    Private _Lbl_FontName() As String = {"MS UI Gothic", "Meiryo UI", "MeiryoKe_UIGothic"}           ' Label / Setting
 
     '---------------------------------------------------<ListView font / row height>
-    Private _Lsv_FontName As String             ' Cmb_FontName.Text
+    Private _Lsv_FontName As String = _Lbl_FontName(0)             ' Cmb_FontName.Text
     ''' <summary>
     ''' _Lsv_FontSize_Id indexes this array, so the index has to stay within its bounds whenever the
     ''' array is replaced or shortened.
     ''' </summary>
-    Private _Lsv_FontSize As Single()           ' Cmb_FontSize.SelectText
-    Private _Lsv_FontSize_Id As Integer         ' Cmb_FontSize.SelectedIndex
-    Private _Lsv_Columns As Integer             ' Table or Tree
+    Private _Lsv_FontSize As Single() = New Single() {9.75, 10.5, 11.25, 12, 12.75, 14.25, 15}           ' Cmb_FontSize.SelectText
+    Private _Lsv_FontSize_Id As Integer = 1         ' Cmb_FontSize.SelectedIndex
+    Private _Lsv_Columns As Integer = 2             ' Table or Tree
     Private _Lsv_Row_Height As Integer          ' 20=Text, 18=Tiny (row height)
     Private _Lsv_Col0_Width As Integer          ' ColumnHeader[0] width
     Private _Lsv_Col2_Width As Integer          ' ColumnHeader[2] width
@@ -264,7 +267,7 @@ Partial Public Class Form_Main
 
     Private _Lsv_DupCheckFlg As Boolean         ' Include Clear After Add
     Private _Lsv_DisplayRows As Integer         ' Row count at current size
-    Private _Lsv_DisplayMode As Integer         ' Display array index
+    Private _Lsv_DisplayMode As Integer = 1         ' Display array index
     Private _Lsv_LabelHeight As Integer         ' Label Height
     Private _Lsv_FrameSize_W As Integer         ' ListView Frame Size Width
     Private _Lsv_FrameSize_H As Integer         ' ListView Frame Size Height
@@ -284,16 +287,16 @@ Partial Public Class Form_Main
     Private _DateModifiedText As String         ' Cols0Width Auto / Fixed Toggle
 
     '---------------------------------------------------<Color Setting Field>
-    Private _AttrColorName() As String          ' Menu_Color_Pallet
-    Private _EmphasisValue() As Single          ' Menu_Emphasis
+    Private _AttrColorName() As String = {"ControlDark", "Magenta", "LightBlue", "WindowText", "Red"}          ' Menu_Color_Pallet
+    Private _EmphasisValue() As Single = {0, 0.9, 0.85, 0.8}          ' Menu_Emphasis
 
     '+++++++++++++++++++++++++++++++++<Common Color>+++++++++++++++++++++++++++++++++
-    Private _ColorSuccess As Color              ' Font Color
-    Private _ColorFailure As Color              ' Font Color
-    Private _ColorBreak As Color                ' Font Color
-    Private _ColorUndo As Color                 ' Font Color
-    Private _ColorMain As Color                 ' Font Color
-    Private _ColorSub As Color                  ' Font Color
+    Private _ColorSuccess As Color = Color.RoyalBlue              ' Font Color
+    Private _ColorFailure As Color = Color.DeepPink              ' Font Color
+    Private _ColorBreak As Color = Color.Red                ' Font Color
+    Private _ColorUndo As Color = Color.ForestGreen                 ' Font Color
+    Private _ColorMain As Color = SystemColors.Highlight                 ' Font Color
+    Private _ColorSub As Color = Color.LimeGreen                  ' Font Color
 
     Private _BackColorSuccess As Color          ' BackColor Success=0, Failure=1, Break=2, Undo=3
     Private _BackColorFailure As Color
