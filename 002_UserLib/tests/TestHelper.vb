@@ -18,6 +18,12 @@ Friend Module TestHelper
         Return target.GetType().GetField(name, Flags).GetValue(target)
     End Function
 
+    ''' <summary>Gives the program the command line it is started with, in place of the test runner's.</summary>
+    Public Sub SetCommandLine(ByVal ParamArray args() As String)
+        Dim app As Object = GetType(Form_Main).Assembly.GetType("UserLib.My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Flags).SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(args))
+    End Sub
+
     Public Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
         target.GetType().GetField(name, Flags).SetValue(target, value)
     End Sub
