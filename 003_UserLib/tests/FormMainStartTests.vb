@@ -1,0 +1,25 @@
+Public Class FormMainStartTests
+    ''' <summary>
+    ''' The program's start: Form_Main is created and shown, and Me_Load reads the INI file
+    ''' through the KERNEL32 stand-in and applies it to the menus, buttons and fields.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_ReadsSettingsFromIniFile()
+        Dim frm As New Form_Main
+        Dim ini As String = CStr(GetField(frm, "_ini_File"))
+        File.WriteAllText(ini, "[Form]" & vbLf & "MessageSound=True" & vbLf & "[Mode]" & vbLf & "TreeMode=2" & vbLf &
+                               "[Log]" & vbLf & "LogFileMaxSize=8192" & vbLf & "[Adjust]" & vbLf & "TimeMpfValue0=200" & vbLf)
+        Try
+            frm.Show()
+            Application.DoEvents()
+            Assert.True(frm.StripMenu_MsgSound.Checked)
+            Assert.Equal(6, frm.Btn_TreeMode.ImageIndex)
+            Assert.Equal(8192, GetField(frm, "_LogFileMaxSize"))
+            Assert.Equal(CheckState.Indeterminate, frm.StripMenu_R5.CheckState)
+        Finally
+            frm.Close()
+            frm.Dispose()
+            File.Delete(ini)
+        End Try
+    End Sub
+End Class
