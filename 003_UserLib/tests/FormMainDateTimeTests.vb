@@ -18,11 +18,17 @@ Public Class FormMainDateTimeTests
         File.Delete(CStr(GetField(frm, "_ini_File")))
     End Sub
 
-    ''' <summary>A date pasted, moved a week and to UTC+9, logged on leaving the pickers, and taken back from the log.</summary>
+    ''' <summary>A list item's modified time taken; a date pasted, moved a week and to UTC+9, logged on leaving the pickers, and taken back from the log.</summary>
     <Fact>
     Public Sub Target_SetByPasteButtonsAndLog()
         Dim frm As Form_Main = ShowForm("[Adjust]" & vbLf & "UTCvalue=+9:00" & vbLf)
+        Dim tmp As String = Path.GetTempFileName()
         Try
+            File.SetLastWriteTime(tmp, New DateTime(2019, 5, 6, 7, 8, 9))
+            Invoke(frm, "Lsv_Add", tmp, 0)
+            frm.ListView.Items(0).Focused = True
+            Invoke(frm, "StripMenu_ItemTime_Click", frm.StripMenu_DateModified, EventArgs.Empty)
+            Assert.Equal(New DateTime(2019, 5, 6, 7, 8, 9), Target(frm))
             Clipboard.SetText("2020/01/02 03:04:05")
             Invoke(frm, "StripMenu_P_Click", frm.StripMenu_P1, EventArgs.Empty)
             Invoke(frm, "Btn_Next_Click", frm.Btn_Next, EventArgs.Empty)
@@ -41,6 +47,7 @@ Public Class FormMainDateTimeTests
             Assert.True(frm.GroupBox3.Enabled)
         Finally
             CloseForm(frm)
+            File.Delete(tmp)
         End Try
     End Sub
 
