@@ -400,9 +400,9 @@ Imports System.Windows.Forms
     End Sub
 
     Private Sub Label_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label.MouseDown
-        ' The forwarded args keep label coordinates, not group box ones. LabelMouseDown is raised
-        ' only with HoverEffect on.
-        OnMouseDown(e)
+        ' The forwarded args are moved into group box coordinates, where LabelRectangle lies.
+        ' LabelMouseDown keeps the label's own and is raised only with HoverEffect on.
+        OnMouseDown(New MouseEventArgs(e.Button, e.Clicks, e.X + Label.Left, e.Y + Label.Top, e.Delta))
         If _HoverEffect = True Then RaiseEvent LabelMouseDown(sender, e)
     End Sub
 
