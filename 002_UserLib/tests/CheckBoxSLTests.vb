@@ -2,31 +2,27 @@ Public Class CheckBoxSLTests
     ''' <summary>A left click released on the box toggles it and raises CheckedChanged once.</summary>
     <Fact>
     Public Sub UserClick_TogglesAndRaisesCheckedChanged()
-        Dim frm As New Form
         Dim chk As New CheckBoxSL With {.TextValue = "ログ書き込み"}
         Dim raised As Integer
         AddHandler chk.CheckedChanged, Sub() raised += 1
-        frm.Controls.Add(chk)
-        Try
+        Using frm As New Form
+            frm.Controls.Add(chk)
             frm.Show()
             Cursor.Position = chk.PointToScreen(New Point(chk.Width \ 2, chk.Height \ 2))
             Invoke(chk, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
             Invoke(chk, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
             Assert.True(chk.Checked)
             Assert.Equal(1, raised)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     ''' <summary>AutoSize fits the mark and the text beside it (the mark alone when there is no
     ''' text) and keeps MinimumHeight; a user resize is undone.</summary>
     <Fact>
     Public Sub AutoSize_FitsMarkAndText()
-        Dim frm As New Form
         Dim chk As New CheckBoxSL With {.MinimumHeight = 30}
-        frm.Controls.Add(chk)
-        Try
+        Using frm As New Form
+            frm.Controls.Add(chk)
             frm.Show()
             Dim markOnly As Size = chk.Size
             chk.Text = "設定ファイル書き込み"
@@ -40,9 +36,7 @@ Public Class CheckBoxSLTests
             Assert.Equal(fitted, chk.Size)
             chk.Text = ""
             Assert.Equal(markOnly, chk.Size)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     ''' <summary>With ThreeState the Space key steps Unchecked, Checked, Indeterminate and back.</summary>
