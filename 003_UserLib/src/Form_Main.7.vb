@@ -141,7 +141,7 @@ Partial Public Class Form_Main
 
     'アイテムの作成日時 (列2) または更新日時 (列3) を変更日時に設定
     Private Sub StripMenu_ItemTime_Click(ByVal sender As Object, ByVal e As EventArgs) Handles StripMenu_CreationTime.Click, StripMenu_DateModified.Click
-        Dim Dt As DateTime = DateTime.Parse(ListView.FocusedItem.SubItems(2 + Convert.ToInt32(sender Is StripMenu_DateModified)).Text)
+        Dim Dt As DateTime = DateTime.Parse(ListView.SelectedItems(0).SubItems(2 + Convert.ToInt32(sender Is StripMenu_DateModified)).Text)
         Pck_Date.Value = Dt
         Pck_Time.Value = Dt
     End Sub

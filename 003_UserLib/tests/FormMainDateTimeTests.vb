@@ -26,7 +26,7 @@ Public Class FormMainDateTimeTests
         Try
             File.SetLastWriteTime(tmp, New DateTime(2019, 5, 6, 7, 8, 9))
             Invoke(frm, "Lsv_Add", tmp, 0)
-            frm.ListView.Items(0).Focused = True
+            frm.ListView.Items(0).Selected = True
             Invoke(frm, "StripMenu_ItemTime_Click", frm.StripMenu_DateModified, EventArgs.Empty)
             Assert.Equal(New DateTime(2019, 5, 6, 7, 8, 9), Target(frm))
             Clipboard.SetText("2020/01/02 03:04:05")
