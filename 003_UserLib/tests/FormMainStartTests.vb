@@ -5,6 +5,7 @@ Public Class FormMainStartTests
     ''' </summary>
     <Fact>
     Public Sub Start_ReadsSettingsFromIniFile()
+        SetCommandLine()
         Dim frm As New Form_Main
         Dim ini As String = CStr(GetField(frm, "_ini_File"))
         File.WriteAllText(ini, "[Form]" & vbLf & "MessageSound=True" & vbLf & "[Mode]" & vbLf & "TreeMode=2" & vbLf &
