@@ -237,7 +237,7 @@ Partial Public Class Form_Main
     Private _M_Adjust_MValue As Single = 1.5          ' 時差
 
     '---------------------------------------------------<Adjust Mode Change Field>
-    Private _Adjust_Time As Integer             ' Adjust_Mode開始時間
+    Private _Adjust_Time As Integer = 540       ' Adjust_Mode開始時間 (_M_Adjust_Time の分)
     Private _Adjust_Name(,) As String = {{"日", "月"}, {"秒", "分"}}           ' 0-19
     Private _Adjust_MpfValue() As Integer = {150, 100, 125, 150, 175, 200}       ' 0-19
     Private _Adjust_D_Mode As Integer           ' Date Adjustmode
