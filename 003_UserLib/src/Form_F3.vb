@@ -96,7 +96,7 @@ Partial Public Class Form_F3
     End Sub
 
     'チェックボックスのOn Off
-    Private Sub Chk_RHS_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Chk_RHS_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Chk_R.CheckedChanged, Chk_H.CheckedChanged, Chk_S.CheckedChanged
         ' This runs only on the first change after Load sets -1, because it moves the state to -2.
         ' It clears all three boxes.
         If _BeforeAttributes = -1 Then
