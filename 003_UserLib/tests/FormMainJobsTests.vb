@@ -1,0 +1,153 @@
+''' <summary>
+''' The timestamp program's list jobs, started through Form_Main's handlers as its events start them,
+''' on files in a temporary folder.
+''' </summary>
+Public Class FormMainJobsTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Private ReadOnly Frm As New Form_Main
+
+    Public Sub New()
+        File.WriteAllText(CStr(GetField(Frm, "_ini_File")), "[Form]" & vbLf)
+        Frm.Show()
+        Application.DoEvents()
+        SetField(Frm, "_LogFileWriting", True)
+        Frm.Lbl_CheckLamp.Visible = False       ' no completion message
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Frm.Close()
+        Frm.Dispose()
+        For Each name As String In {"_ini_File", "_Log_File", "_UndoFile"}
+            File.Delete(CStr(GetField(Frm, name)))
+        Next
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ''' <summary>A file in the temporary folder, last written at 2010/01/01 00:00:00.</summary>
+    Private Function MakeFile(name As String) As String
+        Dim p As String = Path.Combine(Dir, name)
+        File.WriteAllText(p, name)
+        File.SetLastWriteTime(p, New DateTime(2010, 1, 1))
+        Return p
+    End Function
+
+    Private Sub Drop(ParamArray paths() As String)
+        Invoke(Frm, "Me_DragDrop", Frm, New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+    End Sub
+
+    Private Sub Exec()
+        Frm.Pck_Date.Value = New DateTime(2001, 2, 3)
+        Frm.Pck_Time.Value = New DateTime(2001, 2, 3, 4, 5, 6)
+        Invoke(Frm, "Btn_Exec_Click", Frm.Btn_Exec, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Does the action on the modal dialog of type T once it is open.</summary>
+    Private Sub OnDialog(Of T As Form)(action As Action(Of T))
+        Dim tm As New Timer With {.Interval = 300}
+        AddHandler tm.Tick, Sub()
+                                Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                If f Is Nothing Then Return
+                                tm.Dispose()
+                                action(f)
+                            End Sub
+        tm.Start()
+    End Sub
+
+    <Fact>
+    Public Sub Drop_AddsFilesAndFolderInAllMode()
+        Invoke(Frm, "Btn_FileMode_MouseDown", Frm.Btn_FileMode, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
+        Dim sub1 As String = Directory.CreateDirectory(Path.Combine(Dir, "sub")).FullName
+        Drop(MakeFile("a.txt"), MakeFile("b.txt"), sub1)
+        Assert.Equal(3, Frm.ListView.Items.Count)
+        Assert.Equal(1, Frm.ListView.Items(2).ImageIndex)
+        Assert.True(Frm.Btn_Exec.Enabled)
+    End Sub
+
+    ''' <summary>
+    ''' 変換: each file gets the picked date and time plus the step times its place, its row the
+    ''' success colour and the new times; the undo file and the log block are written.
+    ''' </summary>
+    <Fact>
+    Public Sub Exec_ChangesTimesWithStep_WritesUndoAndLog()
+        Dim a As String = MakeFile("a.txt"), b As String = MakeFile("b.txt")
+        Drop(a, b)
+        Frm.Txt_Time_Ajst.Value = 90
+        Exec()
+        Assert.Equal(New DateTime(2001, 2, 3, 4, 5, 6), File.GetLastWriteTime(a))
+        Assert.Equal(New DateTime(2001, 2, 3, 4, 6, 36), File.GetLastWriteTime(b))
+        Assert.Equal("2001/02/03 04:06:36", Frm.ListView.Items(1).SubItems(3).Text)
+        Assert.Equal(GetField(Frm, "_BackColorSuccess"), Frm.ListView.Items(0).SubItems(1).BackColor)
+        Assert.True(Frm.Btn_Undo.Enabled)
+        Dim undo() As String = File.ReadAllLines(CStr(GetField(Frm, "_UndoFile")))(0).Split(ControlChars.Tab)
+        Assert.Equal({"0", a, "2010/01/01 00:00:00", "2001/02/03 04:05:06"}, {undo(0), undo(1), undo(3), undo(5)})
+        Dim log() As String = File.ReadAllLines(CStr(GetField(Frm, "_Log_File")))
+        Assert.Matches("^-- .* : Change 2 items --$", log(0))
+        Assert.Equal({a, "  to"}, {log(1), log(3)})
+    End Sub
+
+    <Fact>
+    Public Sub Undo_PutsOldTimesBack()
+        Dim a As String = MakeFile("a.txt")
+        Drop(a)
+        Exec()
+        OnDialog(Of MessageBoxEx)(Sub(f) f.Close())
+        Invoke(Frm, "Btn_Undo_Click", Frm.Btn_Undo, EventArgs.Empty)
+        Assert.Equal(New DateTime(2010, 1, 1), File.GetLastWriteTime(a))
+        Assert.Equal(GetField(Frm, "_BackColorUndo"), Frm.ListView.Items(0).SubItems(1).BackColor)
+        Assert.Matches(" : Undo ", File.ReadAllLines(CStr(GetField(Frm, "_Log_File")))(0))
+    End Sub
+
+    ''' <summary>Btn_Make: the modified time takes the creation time, whatever the pickers hold.</summary>
+    <Fact>
+    Public Sub Exec_CopiesCreationTimeOntoModifiedTime()
+        Dim a As String = MakeFile("a.txt")
+        Drop(a)
+        Invoke(Frm, "Btn_Make_Click", Frm.Btn_Make, EventArgs.Empty)
+        Exec()
+        Assert.Equal(File.GetCreationTime(a), File.GetLastWriteTime(a))
+    End Sub
+
+    ''' <summary>F5 drops items whose file is gone; Ctrl+A and Delete empty the list.</summary>
+    <Fact>
+    Public Sub ListKeys_RefreshSelectAllAndDelete()
+        Dim b As String = MakeFile("b.txt")
+        Drop(MakeFile("a.txt"), b)
+        File.Delete(b)
+        For Each key As Keys In {Keys.F5, Keys.Control Or Keys.A, Keys.Delete}
+            Invoke(Frm, "ListView_KeyDown", Frm.ListView, New KeyEventArgs(key))
+            If key = Keys.F5 Then Assert.Equal(1, Frm.ListView.Items.Count)
+        Next
+        Assert.Equal(0, Frm.ListView.Items.Count)
+        Assert.False(Frm.Btn_Erase.Enabled)
+    End Sub
+
+    ''' <summary>Tree mode 1 adds a dropped folder's files; the R label turns the read-only filter on.</summary>
+    <Fact>
+    Public Sub ListModes_TreeModeAndAttributeFilter()
+        Directory.CreateDirectory(Path.Combine(Dir, "sub"))
+        File.WriteAllText(Path.Combine(Dir, "sub", "x.txt"), "x")
+        Invoke(Frm, "Btn_TreeMode_Click", Frm.Btn_TreeMode, EventArgs.Empty)
+        Invoke(Frm, "Lbl_Attr_MouseClick", Frm.Lbl_Attr_R, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Assert.Equal(5, Frm.Btn_TreeMode.ImageIndex)
+        Assert.Equal(1, GetField(Frm, "_List_AttrType"))
+        Drop(Path.Combine(Dir, "sub"))
+        Assert.Equal(Path.Combine(Dir, "sub", "x.txt"), Frm.ListView.Items(0).Text)
+    End Sub
+
+    ''' <summary>DateUpdate's results with no dialogs (check mode off).</summary>
+    <Fact>
+    Public Sub DateUpdate_Results()
+        SetField(Frm, "_List_ChckMode", 0)
+        Dim a As String = MakeFile("a.txt")
+        Dim c As DateTime = File.GetCreationTime(a), d As New DateTime(2001, 2, 3)
+        Assert.Equal(1, Invoke(Frm, "DateUpdate", Path.Combine(Dir, "none"), c, d, False))      ' missing
+        Assert.Equal(0, Invoke(Frm, "DateUpdate", Dir, c, d, False))                           ' folder
+        Assert.Equal(d, Directory.GetLastWriteTime(Dir))
+        Assert.Equal(0, Invoke(Frm, "DateUpdate", a, c, d, False))                             ' done
+        Assert.Equal(d, File.GetLastWriteTime(a))
+        Frm.Chk_Make.Checked = False
+        Assert.Equal(-1, Invoke(Frm, "DateUpdate", a, c, d, False))                            ' unchanged
+    End Sub
+End Class
