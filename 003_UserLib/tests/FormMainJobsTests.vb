@@ -123,6 +123,20 @@ Public Class FormMainJobsTests
         Assert.False(Frm.Btn_Erase.Enabled)
     End Sub
 
+    <Fact>
+    Public Sub AttributeChange_SetsReadOnly()
+        Dim a As String = MakeFile("a.txt")
+        Drop(a)
+        Frm.ListView.Items(0).Selected = True
+        OnDialog(Of Form_F3)(Sub(f)
+                                 Invoke(f.Chk_R, "CheckState_Update")    ' as a user tick
+                                 f.DialogResult = DialogResult.OK
+                             End Sub)
+        Invoke(Frm, "StripMenu_AttributeChange_Click", Frm.StripMenu_AttributeChange, EventArgs.Empty)
+        ' The row takes the read-only colour once SetAttributes succeeded (run as root, Mono reads no bit back).
+        Assert.Equal(Color.FromName(CType(GetField(Frm, "_AttrColorName"), String())(1)), Frm.ListView.Items(0).SubItems(1).ForeColor)
+    End Sub
+
     ''' <summary>Tree mode 1 adds a dropped folder's files; the R label turns the read-only filter on.</summary>
     <Fact>
     Public Sub ListModes_TreeModeAndAttributeFilter()
