@@ -73,6 +73,8 @@ Public Class ComboBoxEx
 		SuspendLayout()
 
 		Controls.Add(Frame)
+		' Mono ignores the hole in Frame.Region, so there the frame would cover the combo box.
+		Frame.Visible = Type.GetType("Mono.Runtime") Is Nothing
 
 		CType(Frame, System.ComponentModel.ISupportInitialize).EndInit()
 		ResumeLayout(False)

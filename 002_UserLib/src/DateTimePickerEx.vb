@@ -219,6 +219,8 @@ DefaultValue(System.Windows.Forms.DateTimePickerFormat.Long)> _
 
 		' Keeps the frame above the inner picker whatever order the designer adds them in.
 		Frame.BringToFront()
+		' Mono ignores the hole in Frame.Region, so there the frame would cover the picker.
+		Frame.Visible = Type.GetType("Mono.Runtime") Is Nothing
 
 	End Sub
 	Protected Overrides Sub OnCreateControl()
@@ -268,8 +270,9 @@ DefaultValue(System.Windows.Forms.DateTimePickerFormat.Long)> _
 	End Sub
 
 	Private Sub Me_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Enter
-		' Focus passes to the inner picker so that keys reach it.
-		DateTimePicker.Select()
+		' Focus passes to the inner picker so that keys reach it. Mono raises Enter again while the
+		' picker is being selected, so a picker already active is not selected once more.
+		If ActiveControl IsNot DateTimePicker Then DateTimePicker.Select()
 	End Sub
 
 	''' <summary>

@@ -210,7 +210,8 @@ Public Class TextBoxEx
      Browsable(True)> _
      Public Overrides Property Text() As String
         Get
-            Return _Text
+            ' Nothing, as the designer may set through TextValue, stands for the empty text.
+            Return If(_Text, "")
         End Get
         Set(ByVal Value As String)
             _Text = Value
@@ -397,6 +398,8 @@ Public Class TextBoxEx
             Me.InitializeComponent()
             ' InitializeComponent() 呼び出しの後で初期化を追加します。
             Me.Frame.BringToFront()
+            ' Mono ignores the hole in Frame.Region, so there the frame would cover the TextBox.
+            Me.Frame.Visible = Type.GetType("Mono.Runtime") Is Nothing
         End With
 
     End Sub
@@ -449,10 +452,11 @@ Public Class TextBoxEx
     End Sub
 
     ''' <summary>
-    ''' Focus given to the control moves on to the inner TextBox.
+    ''' Focus given to the control moves on to the inner TextBox. Mono raises Enter again while
+    ''' the TextBox is being selected, so a TextBox already active is not selected once more.
     ''' </summary>
     Private Sub Me_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Enter
-        TextBox.Select()
+        If ActiveControl IsNot TextBox Then TextBox.Select()
     End Sub
 
     Private Sub TextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox.TextChanged

@@ -529,6 +529,8 @@ Public Class NumericTextBox
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Frame.BringToFront()
+        ' Mono ignores the hole in Frame.Region, so there the frame would cover the TextBox.
+        Frame.Visible = Type.GetType("Mono.Runtime") Is Nothing
     End Sub
 #End Region ' コンストラクタ
 
@@ -574,7 +576,8 @@ Public Class NumericTextBox
     End Sub
 
     Private Sub Me_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Enter
-        TextBox.Select()
+        ' Mono raises Enter again while the TextBox is being selected.
+        If ActiveControl IsNot TextBox Then TextBox.Select()
     End Sub
 #End Region ' Meイベント
 
