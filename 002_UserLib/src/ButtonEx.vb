@@ -114,10 +114,11 @@ Public Class ButtonEx
         If Me.Enabled Then
             ' The border is drawn as the default button when this button is the form's
             ' AcceptButton, matched by Name, and focus sits on a control that is neither a Button
-            ' nor directly derived from one. In that case Enter would press this button.
+            ' nor directly derived from one. In that case Enter would press this button, as it
+            ' also would while the form has no active control yet.
             If (Not Me.DesignMode) AndAlso Not Me.FindForm.AcceptButton Is Nothing AndAlso _
                 Me.Name = CType(Me.FindForm.AcceptButton, Button).Name Then
-                Dim tpF As Type = Me.FindForm.ActiveControl.GetType
+                Dim tpF As Type = If(Me.FindForm.ActiveControl, Me.FindForm).GetType
                 isFormAcceptBtn = (tpF.Name <> "Button" AndAlso tpF.BaseType.Name <> "Button")
             End If
             If _onClick OrElse Me.Focused OrElse isFormAcceptBtn Then

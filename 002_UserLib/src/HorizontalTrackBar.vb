@@ -486,6 +486,8 @@ Public Class HorizontalTrackBar
                 Grp.AddLines(New Point() {New Point(0, BasicWidth), _
                                           New Point(BasicWidth, -1), _
                                           New Point(myWidth, BasicWidth)})
+                ' Closed, because Mono leaves the whole region empty when a figure is left open.
+                Grp.CloseFigure()
                 Grp.AddRectangle(New Rectangle(0, BasicWidth, myWidth, BasicHeight))
                 Grp.AddRectangle(New Rectangle(1, FullHeight, FullWidth, 1))
             Case TickStyle.BottomRight
@@ -494,6 +496,7 @@ Public Class HorizontalTrackBar
                 Grp.AddLines(New Point() {New Point(0, BasicHeight), _
                                           New Point(BasicWidth, myHeight), _
                                           New Point(myWidth, BasicHeight)})
+                Grp.CloseFigure()
             Case Else
                 Grp.AddRectangle(New Rectangle(1, 0, FullWidth, 1))
                 Grp.AddRectangle(New Rectangle(0, 1, myWidth, FullHeight - 1))
@@ -741,6 +744,30 @@ Public Class HorizontalTrackBar
         AddHandler Me.SystemColorsChanged, AddressOf Me_SystemColorsChanged '色が変わった時に通る
 
         MyBase.OnCreateControl()
+    End Sub
+
+    ''' <summary>
+    ''' Paints the bar and the tick marks. The bar is BarHeight high, runs along the thumb's travel
+    ''' and is centred on the thumb; _BarRectangle keeps it for click-to-jump. A tick is drawn every
+    ''' TickFrequency values from Minimum, under the thumb's centre for that value, in the
+    ''' _ScaleHeight rows above and/or below the thumb.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        MyBase.OnPaint(e)
+        Dim sz As Size = _Slider_Size(_SliderSize)
+        _BarRectangle = New Rectangle(Padding.Left, Pic_Slider.Top + (sz.Height - _BarHeight) \ 2, _
+                                      Me.Width - Padding.Horizontal, _BarHeight)
+        ControlPaint.DrawBorder3D(e.Graphics, _BarRectangle, Border3DStyle.Sunken)    'バー
+
+        If _TickStyle = TickStyle.None Then Exit Sub
+        Dim rPoint As Double = (Me.Width - Padding.Horizontal - sz.Width) / (_Maximum - _Minimum)
+        Dim pn As New Pen(Me.ForeColor)
+        For v As Integer = _Minimum To _Maximum Step _TickFrequency                   '目盛り
+            Dim x As Integer = Padding.Left + sz.Width \ 2 + Convert.ToInt32((v - _Minimum) * rPoint)
+            If _TickStyle <> TickStyle.BottomRight Then e.Graphics.DrawLine(pn, x, Padding.Top + 1, x, Padding.Top + _ScaleHeight - 2)
+            If _TickStyle <> TickStyle.TopLeft Then e.Graphics.DrawLine(pn, x, Pic_Slider.Bottom + 1, x, Pic_Slider.Bottom + _ScaleHeight - 2)
+        Next
+        pn.Dispose()
     End Sub
 
 #Region "動作に必要なComponent"

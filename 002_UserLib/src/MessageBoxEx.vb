@@ -850,9 +850,10 @@ Public Class MessageBoxEx
         Handles Me.Load
 
         '一つ前のフォーム更新（一瞬チカッとさせる）
-        If Owner.OwnedForms.Length = 1 Then
-            ' OwnedForms includes this dialog. A length of 1 means the owner lies directly
-            ' beneath; otherwise index Length - 2 is the form owned just before this one.
+        If Owner.OwnedForms.Length < 2 Then
+            ' OwnedForms includes this dialog (on Mono it may not, and is then empty). A length of
+            ' 1 or 0 means the owner lies directly beneath; otherwise index Length - 2 is the form
+            ' owned just before this one.
             Owner.Update()
         Else
             Owner.OwnedForms(Owner.OwnedForms.Length - 2).Update()
