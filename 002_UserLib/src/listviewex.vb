@@ -72,9 +72,9 @@ Public Class ListViewEx
             If _LabelDrawingMode = ListViewEx.DrawMode.Detail Then
                 ' Detail mode builds its own ellipsis, so TextRenderer must not add one. Simple
                 ' mode leaves shortening to EndEllipsis.
-                _DrawTextFormatFlags = TextFormatFlags.NoPadding
+                _DrawTextFormatFlags = TextFormatFlags.NoPadding Or TextFormatFlags.SingleLine
             Else
-                _DrawTextFormatFlags = TextFormatFlags.NoPadding Or TextFormatFlags.EndEllipsis
+                _DrawTextFormatFlags = TextFormatFlags.NoPadding Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis
             End If
         End Set
     End Property
@@ -597,7 +597,11 @@ Public Class ListViewEx
     Private _MarkerWidth As Int32 = _Arrow_Width + _MarkerPaddingWidth * 2
 
     Private _DefaultMeasureText As Int32
-    Private _DrawTextFormatFlags As TextFormatFlags = TextFormatFlags.NoPadding
+    ''' <summary>
+    ''' SingleLine, because Mono otherwise wraps a label's last character out of a rectangle only
+    ''' as wide as its ink.
+    ''' </summary>
+    Private _DrawTextFormatFlags As TextFormatFlags = TextFormatFlags.NoPadding Or TextFormatFlags.SingleLine
     Private _DrawStringWidth As Int32
     Private _ExceptWidth As Int32
     Private _PossibleWidth As Int32
