@@ -486,7 +486,7 @@ Public Class HorizontalTrackBar
                 Grp.AddLines(New Point() {New Point(0, BasicWidth), _
                                           New Point(BasicWidth, -1), _
                                           New Point(myWidth, BasicWidth)})
-                ' Closed, because Mono leaves the whole region empty when a figure is left open.
+                ' Closed, because Mono paints nothing through a region with a figure left open.
                 Grp.CloseFigure()
                 Grp.AddRectangle(New Rectangle(0, BasicWidth, myWidth, BasicHeight))
                 Grp.AddRectangle(New Rectangle(1, FullHeight, FullWidth, 1))
