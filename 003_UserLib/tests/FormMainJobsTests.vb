@@ -150,7 +150,7 @@ Public Class FormMainJobsTests
         Assert.Equal(Path.Combine(Dir, "sub", "x.txt"), Frm.ListView.Items(0).Text)
     End Sub
 
-    ''' <summary>DateUpdate's results with no dialogs (check mode off).</summary>
+    ''' <summary>DateUpdate's results: with check mode off no dialog is shown; on, a missing file asks.</summary>
     <Fact>
     Public Sub DateUpdate_Results()
         SetField(Frm, "_List_ChckMode", 0)
@@ -163,5 +163,8 @@ Public Class FormMainJobsTests
         Assert.Equal(d, File.GetLastWriteTime(a))
         Frm.Chk_Make.Checked = False
         Assert.Equal(-1, Invoke(Frm, "DateUpdate", a, c, d, False))                            ' unchanged
+        SetField(Frm, "_List_ChckMode", 1)
+        OnDialog(Of MessageBoxEx)(Sub(f) f.DialogResult = DialogResult.No)
+        Assert.Equal(2, Invoke(Frm, "DateUpdate", Path.Combine(Dir, "none"), c, d, True))       ' missing, asked: No breaks
     End Sub
 End Class
