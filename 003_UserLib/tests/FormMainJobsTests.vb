@@ -40,7 +40,7 @@ Public Class FormMainJobsTests
     Private Sub Exec()
         Frm.Pck_Date.Value = New DateTime(2001, 2, 3)
         Frm.Pck_Time.Value = New DateTime(2001, 2, 3, 4, 5, 6)
-        Invoke(Frm, "Btn_Exec_Click", Frm.Btn_Exec, EventArgs.Empty)
+        Invoke(Frm, "Me_KeyDown", Frm, New KeyEventArgs(Keys.Enter))      ' Enter: 変換
     End Sub
 
     ''' <summary>Does the action on the modal dialog of type T once it is open.</summary>
