@@ -336,8 +336,8 @@ Partial Public Class Form_F2
         'Meのサイズが変わる関数（Me.SizeとかMe.Widthとか）はリサイズイベントを発生
         RemoveHandler Me.Resize, AddressOf Me_Resize
         ' The box is anchored left and right, so widening the form by the gap makes the box reach
-        ' _TextWidth.
-        Me.Width += (_TextWidth - Txt_AfterName.Width) 'Me.Widthで走らせる必要あり
+        ' _TextWidth. Mono does not hold a size set in code to MinimumSize, so the floor is applied here.
+        Me.Width = Math.Max(Me.Width + _TextWidth - Txt_AfterName.Width, Me.MinimumSize.Width) 'Me.Widthで走らせる必要あり
         AddHandler Me.Resize, AddressOf Me_Resize
         Txt_AfterName.SelectionStart = Txt_AfterName.TextLength
         Txt_AfterName.SelectionLength = 0

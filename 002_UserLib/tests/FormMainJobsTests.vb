@@ -145,6 +145,7 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
+    ''' <summary>Undo restores the names; a double-click on Lbl_Blank2 then offers the undo file again.</summary>
     <Fact>
     Public Sub Undo_RestoresTheNamesOfTheLastRun()
         Using m As New MainForm(Ini)
@@ -160,29 +161,40 @@ Public Class FormMainJobsTests
             Assert.True(File.Exists(m.Item("a.txt")) AndAlso File.Exists(m.Item("d/in.txt")))
             Assert.Equal({"a.txt", "d"}, m.Names())
             Assert.Contains(": Undo 2 items --", m.FileText("UserLib.log"))
+            Using MainForm.Answer(Of MessageBoxEx)(Sub(b) b.DialogResult = DialogResult.Yes)
+                Invoke(m.Frm, "Lbl_Blank2_DoubleClick", m.Frm.Lbl_Blank2, EventArgs.Empty)
+            End Using
+            Assert.True(m.Frm.Btn_Undo.Enabled)
         End Using
     End Sub
 
-    ''' <summary>F2 on one item; the first try fails on an existing name, Retry then succeeds.</summary>
+    ''' <summary>
+    ''' F2 on one item, its extension made editable (the dialog keeps at least its design width); the
+    ''' first try fails on an existing name, Retry then succeeds.
+    ''' </summary>
     <Fact>
     Public Sub RenameOne_ByF2AfterRetryIsLogged()
         Using m As New MainForm(Ini)
             m.Drop("a.txt")
-            File.WriteAllText(m.Item("b.txt"), "")
+            File.WriteAllText(m.Item("b.md"), "")
             m.Frm.Btn_Undo.Enabled = True
             m.Frm.ListView.Items(0).Selected = True
+            Dim narrowed As Boolean
             Using f2 As IDisposable = MainForm.Answer(Of Form_F2)(Sub(f)
-                                                  f.Txt_AfterName.Text = "b"
-                                                  f.Btn_Ok.PerformClick()
-                                              End Sub),
+                                                                       Invoke(f.Chk_Ext, "CheckState_Update")
+                                                                       narrowed = f.Width < f.MinimumSize.Width
+                                                                       f.Txt_AfterName.Text = "b.md"
+                                                                       f.Btn_Ok.PerformClick()
+                                                                   End Sub),
                   retry As IDisposable = MainForm.Answer(Of MessageBoxEx)(Sub(b)
-                                                       File.Delete(m.Item("b.txt"))
-                                                       b.DialogResult = DialogResult.Retry
-                                                   End Sub)
+                                                                              File.Delete(m.Item("b.md"))
+                                                                              b.DialogResult = DialogResult.Retry
+                                                                          End Sub)
                 m.Key(Keys.F2)
             End Using
-            Assert.Equal("a.txt", File.ReadAllText(m.Item("b.txt")))
-            Assert.Equal({"b.txt"}, m.Names())
+            Assert.False(narrowed)
+            Assert.Equal("a.txt", File.ReadAllText(m.Item("b.md")))
+            Assert.Equal({"b.md"}, m.Names())
             Assert.Contains(": Rename --", m.FileText("UserLib.log"))
             Assert.False(m.Frm.Btn_Undo.Enabled)
         End Using
