@@ -216,14 +216,20 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
+    ''' <summary>Delete removes the selected rows (the focused one among them); F5 drops the rows of deleted files.</summary>
     <Fact>
-    Public Sub ManageList_F5DropsTheRowsOfDeletedFiles()
+    Public Sub ManageList_DeleteKeyAndF5()
         Using m As New MainForm(Ini)
-            m.Drop("a.txt", "b.txt", "c.txt", "d.txt")
-            File.Delete(m.Item("a.txt"))
-            File.Delete(m.Item("b.txt"))
+            m.Drop("a.txt", "b.txt", "c.txt", "d.txt", "e.txt")
+            m.Frm.ListView.Items(1).Focused = True
+            m.Frm.ListView.Items(1).Selected = True
+            m.Key(Keys.Delete)
+            Assert.Equal({"c.txt", "d.txt", "e.txt"}, m.Names())
+            Assert.Equal(1, m.Frm.ListView.SelectedItems.Count)
+            File.Delete(m.Item("c.txt"))
+            File.Delete(m.Item("d.txt"))
             m.Key(Keys.F5)
-            Assert.Equal({"c.txt", "d.txt"}, m.Names())
+            Assert.Equal({"e.txt"}, m.Names())
         End Using
     End Sub
 
