@@ -387,6 +387,9 @@ Partial Public Class Form_Main
 
 		Me.Opacity = 0
 
+		' The tray icon goes with the window, not with a finalizer that runs after the display is gone.
+		Notify_Icon.Dispose ()
+
 	End Sub
 	
 	Private Sub Me_SystemColorsChanged (sender As Object, e As EventArgs) Handles Me.SystemColorsChanged

@@ -437,9 +437,10 @@ Partial Public Class Form_Main
 
     Private Sub StripMenu_TaskBar_CheckedChanged(sender As Object, e As EventArgs)
         ' flg keeps the maximized state from before the window is minimized. The window is
-        ' minimized while the taskbar setting changes, then returned to that state.
+        ' minimized while the taskbar setting changes, then returned to that state (under Mono
+        ' ShowInTaskbar withdraws it instead).
         Dim showStatus As Boolean, flg As Boolean = _WindowMaximized
-        If Not _WindowMinimized Then
+        If Not _WindowMinimized AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
             showStatus = True
             WindowState = FormWindowState.Minimized
         End If
@@ -454,6 +455,33 @@ Partial Public Class Form_Main
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Mono rebuilds a window whose ShowInTaskbar changes, raises Load again and leaves the old
+    ''' child windows over the new ones. There the value is kept without the rebuild, and a shown
+    ''' window is withdrawn until the window manager has let go of it, so that it reads the value
+    ''' when the window is shown again.
+    ''' </summary>
+    Private Shadows Property ShowInTaskbar As Boolean
+        Get
+            Return MyBase.ShowInTaskbar
+        End Get
+        Set(value As Boolean)
+            If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsHandleCreated Then
+                MyBase.ShowInTaskbar = value
+                Return
+            End If
+            Dim shown As Boolean = Visible
+            If shown Then
+                Visible = False
+                Application.DoEvents()
+                Threading.Thread.Sleep(200)
+            End If
+            GetType(Form).GetField("show_in_taskbar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Me, value)
+            UpdateStyles()
+            Visible = shown
+        End Set
+    End Property
 
     Private Sub StripMenu_Quit_Click(sender As Object, e As EventArgs) Handles StripMenu_Quit.Click
         Close()

@@ -20,4 +20,36 @@ Public Class FormMainStartTests
             File.Delete(ini)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Quitting takes the tray icon away with the window; under Mono an icon left to its finalizer
+    ''' runs after the display is gone and the program crashes or hangs at exit.
+    ''' </summary>
+    <Fact>
+    Public Sub Quit_TakesTheTrayIconAway()
+        Using m As New MainForm("[Form]" & vbLf)
+            Dim gone As Boolean
+            AddHandler m.Frm.Notify_Icon.Disposed, Sub() gone = True
+            m.Frm.Close()
+            Assert.True(gone)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' タスクバー表示 off and on keeps the window as it is: no rebuilt controls, no second Load
+    ''' (which would add the font sizes again).
+    ''' </summary>
+    <Fact>
+    Public Sub TaskbarSwitch_KeepsTheWindow()
+        Using m As New MainForm("[Form]" & vbLf)
+            Dim handle As IntPtr = m.Frm.ListView.Handle
+            Dim sizes As Integer = m.Frm.StripMenu_Cmb_FontSize.Items.Count
+            m.Frm.StripMenu_TaskBar.Checked = False
+            Assert.False(m.Frm.ShowInTaskbar)
+            m.Frm.StripMenu_TaskBar.Checked = True
+            Assert.True(m.Frm.ShowInTaskbar)
+            Assert.Equal(handle, m.Frm.ListView.Handle)
+            Assert.Equal(sizes, m.Frm.StripMenu_Cmb_FontSize.Items.Count)
+        End Using
+    End Sub
 End Class

@@ -905,6 +905,9 @@ Partial Public Class Form_Main
         Loop Until value < 0.0F
 
         Me.Opacity = 0
+
+        ' The tray icon goes with the window, not with a finalizer that runs after the display is gone.
+        Notify_Icon.Dispose()
     End Sub
 
     '----------------------------------------------------------------------------------------------

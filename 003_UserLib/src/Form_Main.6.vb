@@ -39,9 +39,10 @@ Partial Public Class Form_Main
     End Sub
 
     Private Sub StripMenu_TaskBar_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
-        ' The window is minimized while the taskbar setting changes, then returned to its state.
+        ' The window is minimized while the taskbar setting changes, then returned to its state
+        ' (under Mono ShowInTaskbar withdraws it instead).
         Dim showStatus As Boolean, flg As Boolean = _WindowMaximized
-        If Not _WindowMinimized Then
+        If Not _WindowMinimized AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
             showStatus = True
             WindowState = FormWindowState.Minimized
         End If
@@ -56,5 +57,32 @@ Partial Public Class Form_Main
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Mono rebuilds a window whose ShowInTaskbar changes, raises Load again and leaves the old
+    ''' child windows over the new ones. There the value is kept without the rebuild, and a shown
+    ''' window is withdrawn until the window manager has let go of it, so that it reads the value
+    ''' when the window is shown again.
+    ''' </summary>
+    Private Shadows Property ShowInTaskbar As Boolean
+        Get
+            Return MyBase.ShowInTaskbar
+        End Get
+        Set(value As Boolean)
+            If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsHandleCreated Then
+                MyBase.ShowInTaskbar = value
+                Return
+            End If
+            Dim shown As Boolean = Visible
+            If shown Then
+                Visible = False
+                Application.DoEvents()
+                Threading.Thread.Sleep(200)
+            End If
+            GetType(Form).GetField("show_in_taskbar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Me, value)
+            UpdateStyles()
+            Visible = shown
+        End Set
+    End Property
 
 End Class

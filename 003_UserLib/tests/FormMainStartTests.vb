@@ -23,4 +23,34 @@ Public Class FormMainStartTests
             File.Delete(ini)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Quitting takes the tray icon away with the window; under Mono an icon left to its finalizer
+    ''' runs after the display is gone and the program crashes or hangs at exit. タスクバー表示 off
+    ''' and on before it keeps the window as it is: no rebuilt controls, no second Load (which
+    ''' would add the date log's columns again and stop).
+    ''' </summary>
+    <Fact>
+    Public Sub TaskbarSwitchAndQuit()
+        SetCommandLine()
+        Dim frm As New Form_Main
+        Dim ini As String = CStr(GetField(frm, "_ini_File"))
+        File.WriteAllText(ini, "[Form]" & vbLf)
+        Try
+            frm.Show()
+            Application.DoEvents()
+            Dim handle As IntPtr = frm.ListView.Handle
+            frm.StripMenu_TaskBar.Checked = False
+            Assert.False(frm.ShowInTaskbar)
+            frm.StripMenu_TaskBar.Checked = True
+            Assert.Equal(handle, frm.ListView.Handle)
+            Dim gone As Boolean
+            AddHandler frm.Notify_Icon.Disposed, Sub() gone = True
+            frm.Close()
+            Assert.True(gone)
+        Finally
+            frm.Dispose()
+            File.Delete(ini)
+        End Try
+    End Sub
 End Class
