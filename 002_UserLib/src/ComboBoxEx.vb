@@ -75,6 +75,9 @@ Public Class ComboBoxEx
 		Controls.Add(Frame)
 		' Mono ignores the hole in Frame.Region, so there the frame would cover the combo box.
 		Frame.Visible = Type.GetType("Mono.Runtime") Is Nothing
+		' Mono draws an item's text only when a whole line of it fits the item, which text with
+		' Japanese glyphs at some sizes (10.5pt) does not; there OnDrawItem draws the items.
+		If Type.GetType("Mono.Runtime") IsNot Nothing Then DrawMode = DrawMode.OwnerDrawFixed
 
 		CType(Frame, System.ComponentModel.ISupportInitialize).EndInit()
 		ResumeLayout(False)
@@ -103,6 +106,13 @@ Public Class ComboBoxEx
 		AddHandler Me.SystemColorsChanged, AddressOf Me_SystemColorsChanged
 
 		MyBase.OnCreateControl()
+	End Sub
+
+	Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
+		e.DrawBackground()
+		If e.Index >= 0 Then e.Graphics.DrawString(GetItemText(Items(e.Index)), e.Font, New SolidBrush(If(Enabled, e.ForeColor, SystemColors.GrayText)), e.Bounds)
+		e.DrawFocusRectangle()
+		MyBase.OnDrawItem(e)
 	End Sub
 
 	''' <summary>

@@ -221,6 +221,14 @@ DefaultValue(System.Windows.Forms.DateTimePickerFormat.Long)> _
 		Frame.BringToFront()
 		' Mono ignores the hole in Frame.Region, so there the frame would cover the picker.
 		Frame.Visible = Type.GetType("Mono.Runtime") Is Nothing
+		' Mono draws the calendar's days only when a whole line of the font fits a day's cell, which
+		' at some sizes (9pt, 10pt) it does not; there that limit is taken off the calendar's format.
+		If Type.GetType("Mono.Runtime") IsNot Nothing Then
+			Dim bf As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+			Dim mc As Object = DateTimePicker.GetType.GetField("month_calendar", bf).GetValue(DateTimePicker)
+			Dim sf As StringFormat = CType(mc.GetType.GetField("centered_format", bf).GetValue(mc), StringFormat)
+			sf.FormatFlags = sf.FormatFlags And Not StringFormatFlags.LineLimit
+		End If
 
 	End Sub
 	Protected Overrides Sub OnCreateControl()

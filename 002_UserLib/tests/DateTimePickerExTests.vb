@@ -23,4 +23,23 @@ Public Class DateTimePickerExTests
             Assert.Equal(1, changed)
         End Using
     End Sub
+
+    ''' <summary>The drop-down calendar draws its days in the picker's 9pt font: Mono drew none where
+    ''' the font's line was a pixel taller than a day's cell.</summary>
+    <Fact>
+    Public Sub Calendar_DrawsItsDays()
+        Dim dtp As New DateTimePickerEx With {.Font = New Font("Verdana", 9.0F), .Value = New Date(2024, 2, 29)}
+        Dim inner As Control = dtp.Controls("DateTimePicker")
+        Dim cal As MonthCalendar = CType(GetField(inner, "month_calendar"), MonthCalendar)
+        Using frm As New Form, bmp As New Bitmap(300, 300)
+            frm.Controls.Add(dtp)
+            frm.Show()
+            Invoke(inner, "DropDownMonthCalendar")
+            cal.DrawToBitmap(bmp, New Rectangle(Point.Empty, cal.Size))
+            Invoke(inner, "HideMonthCalendar")
+            ' The middle third holds only day numbers (the rows above and below have the names and
+            ' today's line), and they alone are drawn dark there.
+            Assert.Contains(Enumerable.Range(cal.Height \ 3, cal.Height \ 3), Function(y) Enumerable.Range(0, cal.Width).Any(Function(x) bmp.GetPixel(x, y).GetBrightness() < 0.3F))
+        End Using
+    End Sub
 End Class
