@@ -609,9 +609,9 @@ Partial Public Class Form_Main
         If Not IO.File.Exists(TargetPath) Then Return False
 
         '拡張子チェック
-        Dim j As Integer = ".exe.com.obj.bat.cmd.vbs.vbe.js.jse.wsf.wsh.msc.jar.hta.scr.cpl." &
+        Dim j As Integer = (".exe.com.obj.bat.cmd.vbs.vbe.js.jse.wsf.wsh.msc.jar.hta.scr.cpl." &
                            "lnk.url.acm.ocx.ax.cpa.cpi.cpx.dump.ebd.etl.iec.ime.lex.lrc.man.mod.mof." &
-                           "mui.nls.nt.olb.pro.resources.resx.rom.rs.rsp.sdi.sep.tbl.tlb.tsk.tsp.uce.vp.dll.sys.drv.rat.inf.msi.".IndexOf((IO.Path.GetExtension(TargetPath) & ".").ToLower)
+                           "mui.nls.nt.olb.pro.resources.resx.rom.rs.rsp.sdi.sep.tbl.tlb.tsk.tsp.uce.vp.dll.sys.drv.rat.inf.msi.").IndexOf((IO.Path.GetExtension(TargetPath) & ".").ToLower)
 
         ' The extension plus a trailing dot must match a whole dot-delimited token, so ".js." does
         ' not hit ".jse.". A file with no extension searches for "." alone, which is found at

@@ -372,7 +372,7 @@ Partial Public Class Form_Main
         Dim i As Integer
 
         'リストの内容を更新
-        For Each Lsv In ListView.Items
+        For Each Lsv In ListView.Items.Cast(Of ListViewItem).ToArray
             fpath = Lsv.SubItems(0).Text
 
             'ファイルまたはフォルダが存在しないリストは削除
@@ -452,7 +452,7 @@ Partial Public Class Form_Main
             .BeginUpdate()
 
             If state Then
-                For Each lsv In .Items
+                For Each lsv In .Items.Cast(Of ListViewItem).ToArray
                     bcolor = lsv.SubItems(1).BackColor
                     '成功色またはUndo色の項目を削除
                     If (bcolor = _BackColorSuccess) OrElse (bcolor = _BackColorUndo) Then
@@ -476,7 +476,8 @@ Partial Public Class Form_Main
                 'インデックスが有効 (フォーカスあり) な場合
                 If currentIndex <> -1 Then
                     'フォーカスされているアイテムを選択
-                    .Items(.FocusedItem.Index).Selected = True
+                    ' Mono can leave FocusedItem past the last row after a removal, so the index is held to it.
+                    .Items(Math.Min(.FocusedItem.Index, .Items.Count - 1)).Selected = True
                 End If
             Else 'リスト内にアイテムなし
                 '重複チェック不可
@@ -588,7 +589,7 @@ Partial Public Class Form_Main
         ListView.BeginUpdate()
 
         'ウィンドウ色背景(変更なし項目)をすべて削除
-        For Each itm In ListView.Items
+        For Each itm In ListView.Items.Cast(Of ListViewItem).ToArray
             ' Only a back colour equal to SystemColors.Window counts as unchanged. Lsv_Refresh
             ' sets exactly that colour, while Color.Empty from Lsv_BackColor_Clear does not match
             ' and those items are kept.

@@ -43,6 +43,11 @@ Public Class FormMainJobsTests
         Invoke(Frm, "Me_KeyDown", Frm, New KeyEventArgs(Keys.Enter))      ' Enter: 変換
     End Sub
 
+    ''' <summary>The list's paths, top to bottom.</summary>
+    Private Function Items() As String()
+        Return Frm.ListView.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+    End Function
+
     ''' <summary>Does the action on the modal dialog of type T once it is open.</summary>
     Private Sub OnDialog(Of T As Form)(action As Action(Of T))
         Dim tm As New Timer With {.Interval = 300}
@@ -109,18 +114,61 @@ Public Class FormMainJobsTests
         Assert.Equal(File.GetCreationTime(a), File.GetLastWriteTime(a))
     End Sub
 
-    ''' <summary>F5 drops items whose file is gone; Ctrl+A and Delete empty the list.</summary>
+    ''' <summary>F5 drops items whose file is gone (two in a row); Ctrl+A and Delete empty the list.</summary>
     <Fact>
     Public Sub ListKeys_RefreshSelectAllAndDelete()
-        Dim b As String = MakeFile("b.txt")
-        Drop(MakeFile("a.txt"), b)
+        Dim b As String = MakeFile("b.txt"), c As String = MakeFile("c.txt")
+        Drop(MakeFile("a.txt"), b, c)
         File.Delete(b)
+        File.Delete(c)
         For Each key As Keys In {Keys.F5, Keys.Control Or Keys.A, Keys.Delete}
             Invoke(Frm, "ListView_KeyDown", Frm.ListView, New KeyEventArgs(key))
             If key = Keys.F5 Then Assert.Equal(1, Frm.ListView.Items.Count)
         Next
         Assert.Equal(0, Frm.ListView.Items.Count)
         Assert.False(Frm.Btn_Erase.Enabled)
+    End Sub
+
+    ''' <summary>Delete with the middle two of four rows selected, the lower one focused, removes just those two.</summary>
+    <Fact>
+    Public Sub DeleteKey_RemovesPartOfTheList()
+        Dim a As String = MakeFile("a.txt"), d As String = MakeFile("d.txt")
+        Drop(a, MakeFile("b.txt"), MakeFile("c.txt"), d)
+        Frm.ListView.SelectedItems.Clear()
+        Frm.ListView.Items(1).Selected = True
+        Frm.ListView.Items(2).Selected = True
+        Frm.ListView.Items(2).Focused = True
+        Invoke(Frm, "ListView_KeyDown", Frm.ListView, New KeyEventArgs(Keys.Delete))
+        Assert.Equal({a, d}, Items())
+        Assert.Equal(1, Frm.ListView.SelectedItems.Count)
+    End Sub
+
+    ''' <summary>Ctrl+R drops the unchanged rows (two in a row), Erase's middle button then the changed ones.</summary>
+    <Fact>
+    Public Sub Results_ShowOnlyThenEraseFinished()
+        Dim paths() As String = {"a.txt", "b.txt", "c.txt", "d.txt", "e.txt", "f.txt"}.Select(AddressOf MakeFile).ToArray
+        File.SetLastWriteTime(paths(2), New DateTime(2001, 2, 3, 4, 5, 6))
+        File.SetLastWriteTime(paths(3), New DateTime(2001, 2, 3, 4, 5, 6))
+        Drop(paths)
+        Frm.Chk_Make.Checked = False
+        Exec()
+        Invoke(Frm, "ListView_KeyDown", Frm.ListView, New KeyEventArgs(Keys.Control Or Keys.R))
+        Assert.Equal({paths(0), paths(1), paths(4), paths(5)}, Items())
+        Invoke(Frm, "Btn_Erase_MouseDown", Frm.Btn_Erase, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
+        Assert.Empty(Items())
+    End Sub
+
+    ''' <summary>Right-click on a file row offers its time menus and 開く; on a program file no 開く.</summary>
+    <Fact>
+    Public Sub ListMenu_OnAFileRow()
+        Drop(MakeFile("a.txt"), MakeFile("a.exe"))
+        For Each i As Integer In {0, 1}
+            Frm.ListView.SelectedItems.Clear()
+            Frm.ListView.Items(i).Selected = True
+            Invoke(Frm, "ListView_MouseUp", Frm.ListView, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+            Assert.True(Frm.StripMenu_CreationTime.Available AndAlso Frm.StripMenu_DateModified.Available)
+            Assert.Equal(i = 0, Frm.StripMenu_Open.Available)
+        Next
     End Sub
 
     <Fact>
