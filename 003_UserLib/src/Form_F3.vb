@@ -43,6 +43,15 @@ Partial Public Class Form_F3
         Else
             _BeforeAttributes = -2
         End If
+
+        ' The height is fixed; the width runs from the design width to the screen width.
+        _MinClientWidth = Me.ClientSize.Width
+        _MaxClientWidth = Screen.GetWorkingArea(Me).Width
+        _FixClientHeight = Me.ClientSize.Height
+        _MinClientSize = New Size(_MinClientWidth, _FixClientHeight)
+        _MaxClientSize = New Size(_MaxClientWidth, _FixClientHeight)
+        Me_Resize(Me, e)
+        AddHandler Me.Resize, AddressOf Me_Resize
     End Sub
 
     Private Sub Me_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
