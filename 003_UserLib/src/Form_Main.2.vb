@@ -63,9 +63,9 @@ Partial Public Class Form_Main
 
     <DebuggerStepThrough>
     Private Function DriveCheck(Path As String) As Boolean
-        ' UNC paths skip the drive-ready check. The path needs at least two characters or
-        ' Substring throws.
-        If Path.Substring(0, 2) = "\\" Then
+        ' UNC paths, and on a system whose paths are rooted at "/" its rooted paths, skip the
+        ' drive-ready check. Any other path needs at least two characters or Substring throws.
+        If (IO.Path.DirectorySeparatorChar = "/"c AndAlso Path.StartsWith("/")) OrElse Path.Substring(0, 2) = "\\" Then
             Return True
         End If
         If Regex.Match(Path.ToUpper, "^[A-Z]:").Success = True Then
@@ -96,7 +96,7 @@ Partial Public Class Form_Main
                 Return res = 0
             End If
         End If
-        ' A path that is neither UNC nor drive-lettered is rejected.
+        ' A path that is neither UNC, "/"-rooted nor drive-lettered is rejected.
         Return False
     End Function
 

@@ -52,7 +52,7 @@ Public Class FormMainJobsTests
     Private Sub OnDialog(Of T As Form)(action As Action(Of T))
         Dim tm As New Timer With {.Interval = 300}
         AddHandler tm.Tick, Sub()
-                                Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso x IsNot Frm)
                                 If f Is Nothing Then Return
                                 tm.Dispose()
                                 action(f)
@@ -169,6 +169,20 @@ Public Class FormMainJobsTests
             Assert.True(Frm.StripMenu_CreationTime.Available AndAlso Frm.StripMenu_DateModified.Available)
             Assert.Equal(i = 0, Frm.StripMenu_Open.Available)
         Next
+    End Sub
+
+    ''' <summary>The folder dialog (Open in file-and-folder mode) adds the picked folder in tree mode 0, its file in tree mode 1.</summary>
+    <Fact>
+    Public Sub FolderDialog_AddsThePickedFolder()
+        Dim a As String = MakeFile("a.txt")
+        Invoke(Frm, "Btn_FileMode_MouseDown", Frm.Btn_FileMode, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
+        SetField(Frm, "_OpenDirectory", Dir)
+        For treeMode As Integer = 0 To 1                        ' 0 adds the folder, 1 its file
+            OnDialog(Of Form)(Sub(f) f.DialogResult = DialogResult.OK)  ' Mono's dialog form: OK on the path it was opened at
+            Invoke(Frm, "Btn_Open_Click", Frm.Btn_Open, EventArgs.Empty)
+            Invoke(Frm, "Btn_TreeMode_Click", Frm.Btn_TreeMode, EventArgs.Empty)
+        Next
+        Assert.Equal({Dir, a}, Items())
     End Sub
 
     <Fact>
