@@ -322,6 +322,8 @@ Partial Public Class Form_Main
                           MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, _
                           MessageBoxEx.Align.Left, _MessageBoxSound) = Windows.Forms.DialogResult.Yes Then
         StripMenu_ToolTip.Checked = True
+        ' Its CheckedChanged handler is attached only at the end of Me_Load, so it is run here.
+        StripMenu_ToolTip_CheckedChanged(StripMenu_ToolTip, EventArgs.Empty)
         StripMenu_LogWrite.Checked = True
         StripMenu_IniSave.Checked = True
       End If

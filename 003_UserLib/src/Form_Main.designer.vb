@@ -904,7 +904,6 @@ Partial Class Form_Main
         Me.ListView.ContextMenuStrip = Me.ContextMenu_ListView
         Me.ListView.Font = New System.Drawing.Font("MeiryoKe_UIGothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.ListView.FullRowSelect = True
-        Me.ListView.GridLines = True
         Me.ListView.HeaderVisual = UserLib.ListViewEx.Header.Gradation
         Me.ListView.HideSelection = False
         Me.ListView.Location = New System.Drawing.Point(9, 28)
