@@ -456,8 +456,8 @@ NX2:      If ChcKerr Then Exit For
           Next
         End If
         If .Items.Count <> 0 Then                           '残要素がある場合
-          ' Mono can leave FocusedItem past the last row after a removal, so the index is held to it.
-          If (Selidx <> -1) Then .Items(Math.Min(.FocusedItem.Index, .Items.Count - 1)).Selected = True
+          ' IndexOf, as Mono does not renumber FocusedItem.Index inside BeginUpdate after a removal.
+          If (Selidx <> -1) Then .Items(.Items.IndexOf(.FocusedItem)).Selected = True
         Else                                                '残り要素なし
           _Lsv_DupCheckFlg = False
         End If

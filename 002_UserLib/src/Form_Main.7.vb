@@ -221,11 +221,12 @@ Partial Public Class Form_Main
             Else
                 ' A selected target was removed above and now reports index -1, so the precomputed
                 ' Spos is used. An unselected target keeps its place, and inserting at its index
-                ' puts the moved block just before it.
-                If sel.Index = -1 Then
+                ' puts the moved block just before it. IndexOf, as Mono does not renumber sel.Index
+                ' inside BeginUpdate after the removal.
+                If .Items.IndexOf(sel) = -1 Then
                     index = Spos
                 Else
-                    index = sel.Index
+                    index = .Items.IndexOf(sel)
                 End If
             End If
             ' The moved items are inserted in their original relative order, starting at index.

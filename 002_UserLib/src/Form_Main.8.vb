@@ -314,7 +314,10 @@ Partial Public Class Form_Main
       '
       For Each tItem In ListView.SelectedItems
         '----> List情報取得
-        tPathName = tList.Item(tItem.Index)
+        ' Mono does not renumber tItem.Index inside BeginUpdate after the sort or a Remove; IndexOf
+        ' is right on both.
+        Dim tIndex As Integer = ListView.Items.IndexOf(tItem)
+        tPathName = tList.Item(tIndex)
         tDirectoryName = System.IO.Path.GetDirectoryName(tPathName)
         tFileName = System.IO.Path.GetFileNameWithoutExtension(tPathName)
         tExtoName = System.IO.Path.GetExtension(tPathName)
@@ -427,7 +430,7 @@ Partial Public Class Form_Main
         If (tFileName.Length <> 0) OrElse (tExtoName.Length <> 0) Then
           tPathName = IO.Path.Combine(tDirectoryName, tFileName & tExtoName)
           '
-          If (tPathName = tList.Item(tItem.Index)) Then           ' 変化なし
+          If (tPathName = tList.Item(tIndex)) Then                ' 変化なし
             If (tPathName <> tItem.Text) Then                        ' 変化あり
               tSR.WriteLine("*" & vbTab & tItem.Text & vbTab & tPathName)
               '=== ファイル名以外のフルパス更新対象取り込み
@@ -438,7 +441,7 @@ Partial Public Class Form_Main
             '=== ファイル名変更
             Do
               ' NameUpdate is retried while it returns 4.
-              tRslt = NameUpdate(tList.Item(tItem.Index), tPathName, tRemove)
+              tRslt = NameUpdate(tList.Item(tIndex), tPathName, tRemove)
             Loop While (tRslt = 4)
 
             Select Case tRslt
@@ -446,16 +449,16 @@ Partial Public Class Form_Main
                 '履歴書込み
                 tSR.WriteLine(tItem.ImageIndex & vbTab & tItem.Text & vbTab & tPathName)
                 If (tItem.ImageIndex <> 0) Then
-                  For tCnt = tItem.Index + 1 To tList.Count - 1
+                  For tCnt = tIndex + 1 To tList.Count - 1
                     ' Only entries directly after this one whose paths start with its old path
                     ' plus "\" are rewritten, and the loop stops at the first entry that does not,
                     ' so entries under a path must follow it in list order. The "\" keeps "C:\ab"
                     ' from matching "C:\a".
-                    If (tList.Item(tCnt).IndexOf(tList.Item(tItem.Index) & "\") <> 0) Then Exit For
+                    If (tList.Item(tCnt).IndexOf(tList.Item(tIndex) & "\") <> 0) Then Exit For
                     ' A count of 1 replaces only the leading prefix, e.g. "C:\a\x.txt" becomes
                     ' "C:\b\x.txt" when "C:\a" was renamed to "C:\b".
                     tList.Item(tCnt) = Replace(tList.Item(tCnt),
-                                             tList.Item(tItem.Index), tPathName, 1, 1)
+                                             tList.Item(tIndex), tPathName, 1, 1)
                   Next tCnt
                 End If
 
@@ -466,10 +469,10 @@ Partial Public Class Form_Main
                   tItem.SubItems.Item(2).Text = System.IO.Path.GetExtension(tPathName)
                   Lsv_BackColor_Set(tItem, _BackColorSuccess)
                 Else
-                  ' The entry leaves tList before the item leaves the view, while tItem.Index is
+                  ' The entry leaves tList before the item leaves the view, while tIndex is
                   ' still valid. Both must shrink together so tList indexes keep matching item
                   ' indexes.
-                  tList.RemoveAt(tItem.Index)                         ' <-- 完了データは削除
+                  tList.RemoveAt(tIndex)                              ' <-- 完了データは削除
                   tItem.Remove()
                 End If
 

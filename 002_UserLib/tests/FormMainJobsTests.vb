@@ -145,6 +145,41 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The run sorts the list by path first: on a list dropped out of that order each row still
+    ''' pairs with its own file, in the list, the undo file and the undo.
+    ''' </summary>
+    <Fact>
+    Public Sub Rename_UnsortedListPairsEachRowWithItsFile()
+        Using m As New MainForm(Ini)
+            m.Drop("zeta.txt", "alpha.txt", "Mid.txt", "beta.txt")
+            m.Frm.Cmb_File.SelectedValue = 2
+            Using MainForm.Answer(Of MessageBoxEx)(Sub(b) b.DialogResult = DialogResult.OK)
+                Invoke(m.Frm, "Btn_Exec_Click", m.Frm.Btn_Exec, EventArgs.Empty)
+                Assert.Equal({"alpha.txt", "beta.txt", "mid.txt", "zeta.txt"}, m.Names())
+                Assert.Equal({"2", "0" & vbTab & m.Item("Mid.txt") & vbTab & m.Item("mid.txt")}, File.ReadAllLines(Path.Combine(m.Dir, "UserLib.Undo")))
+                Invoke(m.Frm, "Btn_Undo_Click", m.Frm.Btn_Undo, EventArgs.Empty)
+            End Using
+            Assert.Equal("Mid.txt", File.ReadAllText(m.Item("Mid.txt")))
+        End Using
+    End Sub
+
+    ''' <summary>With /c0 each renamed row leaves the list as its file is renamed.</summary>
+    <Fact>
+    Public Sub Rename_NoCheckModeRemovesEachRenamedRow()
+        Using m As New MainForm(Ini, False)
+            MainForm.SetCommandLine({"/c0"})
+            m.Start()
+            m.Drop("C.txt", "a.txt", "B.txt")
+            m.Frm.Cmb_File.SelectedValue = 2
+            Using MainForm.Answer(Of MessageBoxEx)(Sub(b) b.DialogResult = DialogResult.OK)
+                Invoke(m.Frm, "Btn_Exec_Click", m.Frm.Btn_Exec, EventArgs.Empty)
+            End Using
+            Assert.Equal({"a.txt"}, m.Names())
+            Assert.Equal({"B.txt", "C.txt"}, {File.ReadAllText(m.Item("b.txt")), File.ReadAllText(m.Item("c.txt"))})
+        End Using
+    End Sub
+
     ''' <summary>Undo restores the names; a double-click on Lbl_Blank2 then offers the undo file again.</summary>
     <Fact>
     Public Sub Undo_RestoresTheNamesOfTheLastRun()
@@ -216,7 +251,10 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
-    ''' <summary>Delete removes the selected rows (the focused one among them); F5 drops the rows of deleted files.</summary>
+    ''' <summary>
+    ''' Delete removes the selected rows (the focused one among them) and selects the focused row;
+    ''' F5 drops the rows of deleted files.
+    ''' </summary>
     <Fact>
     Public Sub ManageList_DeleteKeyAndF5()
         Using m As New MainForm(Ini)
@@ -226,6 +264,11 @@ Public Class FormMainJobsTests
             m.Key(Keys.Delete)
             Assert.Equal({"c.txt", "d.txt", "e.txt"}, m.Names())
             Assert.Equal(1, m.Frm.ListView.SelectedItems.Count)
+            m.Frm.ListView.SelectedItems.Clear()
+            m.Frm.ListView.Items(0).Focused = True
+            m.Frm.ListView.Items(0).Selected = True
+            m.Key(Keys.Delete)
+            Assert.Equal("d.txt", m.Frm.ListView.SelectedItems(0).SubItems(1).Text)
             File.Delete(m.Item("c.txt"))
             File.Delete(m.Item("d.txt"))
             m.Key(Keys.F5)
@@ -249,6 +292,19 @@ Public Class FormMainJobsTests
             Assert.Equal({"Xa.txt", "Xb.txt"}, m.Names())
             Invoke(m.Frm, "Btn_Erase_MouseDown", m.Frm.Btn_Erase, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
             Assert.Empty(m.Names())
+        End Using
+    End Sub
+
+    ''' <summary>A row dragged down and dropped on an unselected row lands just before it.</summary>
+    <Fact>
+    Public Sub ManageList_DraggedRowLandsBeforeTheTarget()
+        Using m As New MainForm(Ini)
+            m.Drop("b2", "c3", "e5", "a1", "d4")
+            m.Frm.ListView.Items(0).Selected = True
+            Dim r As Rectangle = m.Frm.ListView.Items(3).Bounds
+            Dim pt As Point = m.Frm.ListView.PointToScreen(New Point(r.X + 5, r.Y + r.Height \ 2))
+            Invoke(m.Frm, "ListView_DragDrop", m.Frm.ListView, New DragEventArgs(Nothing, 0, pt.X, pt.Y, DragDropEffects.Move, DragDropEffects.Move))
+            Assert.Equal({"c3", "e5", "b2", "a1", "d4"}, m.Names())
         End Using
     End Sub
 
