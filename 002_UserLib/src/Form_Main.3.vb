@@ -457,9 +457,9 @@ Partial Public Class Form_Main
         swF = CBool(infoF.Attributes And FileAttributes.Directory)
         If swF Then
             Title = "フォルダ名の変更"
-            ' A prefix search for "folder\" finds list items inside this folder. Renaming the
-            ' folder would leave those paths stale.
-            If IsNothing(lsv.FindItemWithText(selectedItem & "\", False, 0, True)) = False Then
+            ' A prefix search for the folder and the separator finds list items inside this
+            ' folder. Renaming the folder would leave those paths stale.
+            If IsNothing(lsv.FindItemWithText(selectedItem & Path.DirectorySeparatorChar, False, 0, True)) = False Then
                 ShowWarningMessage("リスト内に同じフォルダのアイテムがある為、" & vbCrLf & _
                                    Title & "はできません。", _
                                    selectedItem, _

@@ -451,10 +451,10 @@ Partial Public Class Form_Main
                 If (tItem.ImageIndex <> 0) Then
                   For tCnt = tIndex + 1 To tList.Count - 1
                     ' Only entries directly after this one whose paths start with its old path
-                    ' plus "\" are rewritten, and the loop stops at the first entry that does not,
-                    ' so entries under a path must follow it in list order. The "\" keeps "C:\ab"
-                    ' from matching "C:\a".
-                    If (tList.Item(tCnt).IndexOf(tList.Item(tIndex) & "\") <> 0) Then Exit For
+                    ' plus the separator are rewritten, and the loop stops at the first entry that
+                    ' does not, so entries under a path must follow it in list order. The separator
+                    ' keeps "C:\ab" from matching "C:\a".
+                    If (tList.Item(tCnt).IndexOf(tList.Item(tIndex) & Path.DirectorySeparatorChar) <> 0) Then Exit For
                     ' A count of 1 replaces only the leading prefix, e.g. "C:\a\x.txt" becomes
                     ' "C:\b\x.txt" when "C:\a" was renamed to "C:\b".
                     tList.Item(tCnt) = Replace(tList.Item(tCnt),
@@ -763,7 +763,7 @@ Partial Public Class Form_Main
             If (tCnt = 0) Then
               If (tParentNo <> 0) Then
                 For tDummy = tIndex + 1 To tList.Count - 1
-                  If (tList.Item(tDummy).IndexOf(tList.Item(tIndex) & "\") <> 0) Then Exit For
+                  If (tList.Item(tDummy).IndexOf(tList.Item(tIndex) & Path.DirectorySeparatorChar) <> 0) Then Exit For
                   tList.Item(tDummy) = Replace(tList.Item(tDummy), tList.Item(tIndex), tBufArray(1), 1, 1)
                 Next tDummy
                 tParent = 0

@@ -180,6 +180,24 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
+    ''' <summary>A folder listed with its file (tree mode): the run and its undo rename both.</summary>
+    <Fact>
+    Public Sub Rename_FolderAndItsFileInOneRunAndUndo()
+        Using m As New MainForm(Ini & "TreeMode=1" & vbLf)
+            Directory.CreateDirectory(m.Item("d"))
+            File.WriteAllText(m.Item("d/x.txt"), "x")
+            m.Drop("d/")
+            m.Frm.Cmb_File.SelectedValue = 11
+            m.Frm.Cmb_Text_1.Text = "_y"
+            Using MainForm.Answer(Of MessageBoxEx)(Sub(b) b.DialogResult = DialogResult.OK)
+                Invoke(m.Frm, "Btn_Exec_Click", m.Frm.Btn_Exec, EventArgs.Empty)
+                Assert.True(File.Exists(m.Item("d_y/x_y.txt")))
+                Invoke(m.Frm, "Btn_Undo_Click", m.Frm.Btn_Undo, EventArgs.Empty)
+            End Using
+            Assert.True(File.Exists(m.Item("d/x.txt")))
+        End Using
+    End Sub
+
     ''' <summary>Undo restores the names; a double-click on Lbl_Blank2 then offers the undo file again.</summary>
     <Fact>
     Public Sub Undo_RestoresTheNamesOfTheLastRun()
