@@ -476,8 +476,8 @@ Partial Public Class Form_Main
                 'インデックスが有効 (フォーカスあり) な場合
                 If currentIndex <> -1 Then
                     'フォーカスされているアイテムを選択
-                    ' Mono can leave FocusedItem past the last row after a removal, so the index is held to it.
-                    .Items(Math.Min(.FocusedItem.Index, .Items.Count - 1)).Selected = True
+                    ' IndexOf, as Mono does not renumber FocusedItem.Index inside BeginUpdate after a removal.
+                    .Items(.Items.IndexOf(.FocusedItem)).Selected = True
                 End If
             Else 'リスト内にアイテムなし
                 '重複チェック不可

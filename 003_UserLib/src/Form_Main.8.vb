@@ -494,7 +494,8 @@ Partial Public Class Form_Main
             If sel Is Nothing Then
                 index = If(pt.Y < _Lsv_LabelHeight, 0, .Items.Count)
             Else
-                index = If(sel.Index = -1, Spos, sel.Index)
+                ' IndexOf, as Mono does not renumber sel.Index inside BeginUpdate after the removal.
+                index = If(.Items.IndexOf(sel) = -1, Spos, .Items.IndexOf(sel))
             End If
             For i As Integer = 0 To selset.Count - 1
                 .Items.Insert(index + i, selset(i))

@@ -140,7 +140,20 @@ Public Class FormMainJobsTests
         Frm.ListView.Items(2).Focused = True
         Invoke(Frm, "ListView_KeyDown", Frm.ListView, New KeyEventArgs(Keys.Delete))
         Assert.Equal({a, d}, Items())
-        Assert.Equal(1, Frm.ListView.SelectedItems.Count)
+        Assert.Equal({d}, Frm.ListView.SelectedItems.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    ''' <summary>A row dragged down lands just before the unselected row it is dropped on.</summary>
+    <Fact>
+    Public Sub ListDrag_RowLandsBeforeTheTarget()
+        Dim p() As String = {"b2", "c3", "e5", "a1", "d4"}.Select(AddressOf MakeFile).ToArray
+        Drop(p)
+        Frm.ListView.SelectedItems.Clear()
+        Frm.ListView.Items(0).Selected = True
+        Dim r As Rectangle = Frm.ListView.Items(3).Bounds
+        Dim pt As Point = Frm.ListView.PointToScreen(New Point(r.X + 5, r.Y + r.Height \ 2))
+        Invoke(Frm, "ListView_DragDrop", Frm.ListView, New DragEventArgs(Nothing, 0, pt.X, pt.Y, DragDropEffects.Move, DragDropEffects.Move))
+        Assert.Equal({p(1), p(2), p(0), p(3), p(4)}, Items())
     End Sub
 
     ''' <summary>Ctrl+R drops the unchanged rows (two in a row), Erase's middle button then the changed ones.</summary>
