@@ -457,30 +457,13 @@ Partial Public Class Form_Main
         End If
     End Sub
 
-    ''' <summary>
-    ''' Mono rebuilds a window whose ShowInTaskbar changes, raises Load again and leaves the old
-    ''' child windows over the new ones. There the value is kept without the rebuild, and a shown
-    ''' window is withdrawn until the window manager has let go of it, so that it reads the value
-    ''' when the window is shown again.
-    ''' </summary>
+    ''' <summary>Set through SetShowInTaskbar, which keeps the window whole under Mono.</summary>
     Private Shadows Property ShowInTaskbar As Boolean
         Get
             Return MyBase.ShowInTaskbar
         End Get
         Set(value As Boolean)
-            If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsHandleCreated Then
-                MyBase.ShowInTaskbar = value
-                Return
-            End If
-            Dim shown As Boolean = Visible
-            If shown Then
-                Visible = False
-                Application.DoEvents()
-                Threading.Thread.Sleep(200)
-            End If
-            GetType(Form).GetField("show_in_taskbar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Me, value)
-            UpdateStyles()
-            Visible = shown
+            SetShowInTaskbar(Me, value)
         End Set
     End Property
 

@@ -137,4 +137,27 @@ Friend Module Generic_Module
         Return s.ToString()
     End Function
 
+    ''' <summary>
+    ''' Sets frm.ShowInTaskbar. Mono rebuilds a window whose ShowInTaskbar changes, raises Load
+    ''' again and leaves the old child windows over the new ones. There the value is kept without
+    ''' the rebuild, and a shown window is withdrawn until the window manager has let go of it, so
+    ''' that it reads the value when the window is shown again.
+    ''' </summary>
+    Public Sub SetShowInTaskbar(ByVal frm As Form, ByVal value As Boolean)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse Not frm.IsHandleCreated Then
+            frm.ShowInTaskbar = value
+            Return
+        End If
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim shown As Boolean = frm.Visible
+        If shown Then
+            frm.Visible = False
+            Application.DoEvents()
+            Threading.Thread.Sleep(200)
+        End If
+        GetType(Form).GetField("show_in_taskbar", flags).SetValue(frm, value)
+        GetType(Control).GetMethod("UpdateStyles", flags).Invoke(frm, Nothing)
+        frm.Visible = shown
+    End Sub
+
 End Module
