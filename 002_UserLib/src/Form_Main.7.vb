@@ -421,9 +421,15 @@ Partial Public Class Form_Main
                 WindowState = FormWindowState.Normal
             End If
             Refresh()
+            ' Mono raises no Resize when the window comes back; on Windows Me_Resize has cleared it.
+            _WindowMinimized = False
         Else
             ' The window is not minimized while CheckOpenForms reports open forms.
             If CheckOpenForms() Then Exit Sub
+            ' Set here, as Mono's Resize can read the state before the window manager has set it (a
+            ' maximized window passes through Normal on its way down).
+            _WindowMaximized = (WindowState = FormWindowState.Maximized)
+            _WindowMinimized = True
             WindowState = FormWindowState.Minimized
         End If
     End Sub

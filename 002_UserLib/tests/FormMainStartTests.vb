@@ -52,4 +52,21 @@ Public Class FormMainStartTests
             Assert.Equal(sizes, m.Frm.StripMenu_Cmb_FontSize.Items.Count)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' With the taskbar entry off, tray clicks minimize and restore the window in turn; the tray
+    ''' menu shows 設定 only while the window is up.
+    ''' </summary>
+    <Fact>
+    Public Sub TrayClicks_MinimizeAndRestoreInTurn()
+        Using m As New MainForm("[Form]" & vbLf)
+            m.Frm.StripMenu_TaskBar.Checked = False
+            For Each state As FormWindowState In {FormWindowState.Minimized, FormWindowState.Normal, FormWindowState.Minimized}
+                Invoke(m.Frm, "Notify_Icon_MouseClick", m.Frm.Notify_Icon, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                WindowManagerSets(m.Frm, state)
+                Invoke(m.Frm, "Notify_Icon_MouseDown", m.Frm.Notify_Icon, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+                Assert.Equal(state = FormWindowState.Normal, m.Frm.StripMenu_Setting.Available)
+            Next
+        End Using
+    End Sub
 End Class

@@ -27,4 +27,24 @@ Friend Module TestHelper
     Public Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
         target.GetType().GetField(name, Flags).SetValue(target, value)
     End Sub
+
+    ''' <summary>
+    ''' Plays the window manager, which Xvfb lacks: the form's window takes that state as Mono reads
+    ''' it when the manager changes _NET_WM_STATE, and gets the WM_WINDOWPOSCHANGED Mono sends then.
+    ''' </summary>
+    Public Sub WindowManagerSets(ByVal frm As Form, ByVal state As FormWindowState)
+        Dim hwnd As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd").GetMethod("ObjectFromHandle").Invoke(Nothing, {frm.Handle})
+        Settle()
+        SetField(hwnd, "cached_window_state", state)
+        Invoke(frm, "WndProc", Message.Create(frm.Handle, &H47, IntPtr.Zero, IntPtr.Zero))
+        Settle()
+    End Sub
+
+    ''' <summary>Lets the X server's answers to the form's last changes arrive and be handled.</summary>
+    Private Sub Settle()
+        For i As Integer = 1 To 5
+            Threading.Thread.Sleep(50)
+            Application.DoEvents()
+        Next
+    End Sub
 End Module

@@ -961,12 +961,13 @@ Partial Public Class Form_Main
         If Me.WindowState = FormWindowState.Minimized Then
             _WindowMinimized = True
             ' The form is hidden while minimized; on restore the timer fades it back in after 100
-            ' ms.
-            Me.Opacity = 0
+            ' ms. Not under Mono, whose Opacity rewrites the window state and loses the minimize.
+            If Type.GetType("Mono.Runtime") Is Nothing Then Me.Opacity = 0
             Exit Sub
         ElseIf _WindowMinimized Then
             _WindowMinimized = False
-            _onDelaySetting = True
+            ' The fade-in only where the minimize hid the form (not under Mono).
+            _onDelaySetting = Me.Opacity < 1
             DelaySettingTimer.Interval = 100
             DelaySettingTimer.Start()
             Exit Sub

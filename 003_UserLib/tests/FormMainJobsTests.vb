@@ -242,4 +242,19 @@ Public Class FormMainJobsTests
         OnDialog(Of MessageBoxEx)(Sub(f) f.DialogResult = DialogResult.No)
         Assert.Equal(2, Invoke(Frm, "DateUpdate", Path.Combine(Dir, "none"), c, d, True))       ' missing, asked: No breaks
     End Sub
+
+    ''' <summary>
+    ''' With the taskbar entry off, tray clicks minimize and restore the window in turn; the tray
+    ''' menu shows 設定 only while the window is up.
+    ''' </summary>
+    <Fact>
+    Public Sub TrayClicks_MinimizeAndRestoreInTurn()
+        Frm.StripMenu_TaskBar.Checked = False
+        For Each state As FormWindowState In {FormWindowState.Minimized, FormWindowState.Normal, FormWindowState.Minimized}
+            Invoke(Frm, "Notify_Icon_MouseClick", Frm.Notify_Icon, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            WindowManagerSets(Frm, state)
+            Invoke(Frm, "Notify_Icon_MouseDown", Frm.Notify_Icon, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+            Assert.Equal(state = FormWindowState.Normal, Frm.StripMenu_Setting.Available)
+        Next
+    End Sub
 End Class
