@@ -297,8 +297,10 @@ Partial Public Class Form_F2
             AddHandler Txt_AfterName.TextChanged, AddressOf Txt_AfterName_TextChanged
         End If
 
-        ' OK is hidden while the name is empty or equal to the old name.
+        ' OK is hidden while the name is empty or equal to the old name, and disabled with it, as Mono's
+        ' Enter would move the focus onto the hidden AcceptButton (where Space clicks it).
         Btn_Ok.Visible = IIf(Txt_AfterName.TextLength = 0 OrElse Txt_AfterName.Text = Txt_BeforeName.Text, False, True)
+        Btn_Ok.Enabled = Btn_Ok.Visible
 
         'ここから幅調節
         SetTextWidth()
@@ -332,6 +334,7 @@ Partial Public Class Form_F2
             Txt_BeforeName.Text = _wName
         End If
         Btn_Ok.Visible = IIf(Txt_AfterName.TextLength = 0 OrElse Txt_AfterName.Text = Txt_BeforeName.Text, False, True)
+        Btn_Ok.Enabled = Btn_Ok.Visible
         SetTextWidth()
         'Meのサイズが変わる関数（Me.SizeとかMe.Widthとか）はリサイズイベントを発生
         RemoveHandler Me.Resize, AddressOf Me_Resize

@@ -430,6 +430,7 @@ NX2:      If ChcKerr Then Exit For
       Dim Bcolor As Color
       Dim PrevCnt As Integer = ListView.Items.Count
       Dim Selidx As Integer
+      Dim SelItem As ListViewItem = ListView.FocusedItem
       With ListView
         Try
           ' FocusedItem is Nothing when no item has focus. The exception marks this as -1.
@@ -456,8 +457,8 @@ NX2:      If ChcKerr Then Exit For
           Next
         End If
         If .Items.Count <> 0 Then                           '残要素がある場合
-          ' IndexOf, as Mono does not renumber FocusedItem.Index inside BeginUpdate after a removal.
-          If (Selidx <> -1) Then .Items(.Items.IndexOf(.FocusedItem)).Selected = True
+          ' The focused row while it is left (Mono moves FocusedItem to its old index), else FocusedItem by IndexOf (Mono keeps Index stale).
+          If (Selidx <> -1) Then .Items(.Items.IndexOf(If(.Items.Contains(SelItem), SelItem, .FocusedItem))).Selected = True
         Else                                                '残り要素なし
           _Lsv_DupCheckFlg = False
         End If

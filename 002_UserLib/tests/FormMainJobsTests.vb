@@ -253,6 +253,25 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
+    ''' <summary>F2 with the name emptied: Enter (変更 hidden) leaves the focus in the name box.</summary>
+    <Fact>
+    Public Sub RenameOne_EnterOnAnEmptyNameKeepsTheFocusInTheBox()
+        Using m As New MainForm(Ini)
+            m.Drop("a.txt")
+            m.Frm.ListView.Items(0).Selected = True
+            Dim inBox As Boolean
+            Using MainForm.Answer(Of Form_F2)(Sub(f)
+                                                  f.Txt_AfterName.Text = ""
+                                                  Invoke(f, "ProcessDialogKey", Keys.Enter)
+                                                  inBox = f.Txt_AfterName.ContainsFocus
+                                                  f.Close()
+                                              End Sub)
+                m.Key(Keys.F2)
+            End Using
+            Assert.True(inBox)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Attributes_ByF3SetReadOnly()
         Using m As New MainForm(Ini)
@@ -310,6 +329,25 @@ Public Class FormMainJobsTests
             Assert.Equal({"Xa.txt", "Xb.txt"}, m.Names())
             Invoke(m.Frm, "Btn_Erase_MouseDown", m.Frm.Btn_Erase, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
             Assert.Empty(m.Names())
+        End Using
+    End Sub
+
+    ''' <summary>Erase's middle button removes the renamed rows above the focused row, which stays the one selected.</summary>
+    <Fact>
+    Public Sub ManageList_EraseFinishedKeepsTheFocusedRowSelected()
+        Using m As New MainForm(Ini)
+            m.Drop("a.txt", "b.txt", "c.txt")
+            m.Frm.Cmb_File.SelectedValue = 10
+            m.Frm.Cmb_Text_1.Text = "X"
+            Using MainForm.Answer(Of MessageBoxEx)(Sub(b) b.DialogResult = DialogResult.OK)
+                Invoke(m.Frm, "Btn_Exec_Click", m.Frm.Btn_Exec, EventArgs.Empty)
+            End Using
+            m.Drop("d.txt", "e.txt")
+            m.Frm.ListView.SelectedItems.Clear()
+            m.Frm.ListView.Items(3).Selected = True
+            m.Frm.ListView.Items(3).Focused = True
+            Invoke(m.Frm, "Btn_Erase_MouseDown", m.Frm.Btn_Erase, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
+            Assert.Equal({"d.txt"}, m.Frm.ListView.SelectedItems.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         End Using
     End Sub
 

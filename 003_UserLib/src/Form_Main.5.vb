@@ -437,6 +437,7 @@ Partial Public Class Form_Main
         Dim bcolor As Color
         Dim lsv As ListViewItem
         Dim old_cnt As Integer
+        Dim currentItem As ListViewItem = ListView.FocusedItem
 
         old_cnt = ListView.Items.Count
 
@@ -476,8 +477,8 @@ Partial Public Class Form_Main
                 'インデックスが有効 (フォーカスあり) な場合
                 If currentIndex <> -1 Then
                     'フォーカスされているアイテムを選択
-                    ' IndexOf, as Mono does not renumber FocusedItem.Index inside BeginUpdate after a removal.
-                    .Items(.Items.IndexOf(.FocusedItem)).Selected = True
+                    ' The focused row while it is left (Mono moves FocusedItem to its old index), else FocusedItem by IndexOf (Mono keeps Index stale).
+                    .Items(.Items.IndexOf(If(.Items.Contains(currentItem), currentItem, .FocusedItem))).Selected = True
                 End If
             Else 'リスト内にアイテムなし
                 '重複チェック不可

@@ -171,6 +171,20 @@ Public Class FormMainJobsTests
         Assert.Empty(Items())
     End Sub
 
+    ''' <summary>Erase's middle button removes the changed rows above the focused row, which stays the one selected.</summary>
+    <Fact>
+    Public Sub EraseFinished_KeepsTheFocusedRowSelected()
+        Drop(MakeFile("a.txt"), MakeFile("b.txt"), MakeFile("c.txt"))
+        Exec()
+        Dim d As String = MakeFile("d.txt")
+        Drop(d, MakeFile("e.txt"))
+        Frm.ListView.SelectedItems.Clear()
+        Frm.ListView.Items(3).Selected = True
+        Frm.ListView.Items(3).Focused = True
+        Invoke(Frm, "Btn_Erase_MouseDown", Frm.Btn_Erase, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
+        Assert.Equal({d}, Frm.ListView.SelectedItems.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
     ''' <summary>Right-click on a file row offers its time menus and 開く; on a program file no 開く.</summary>
     <Fact>
     Public Sub ListMenu_OnAFileRow()
