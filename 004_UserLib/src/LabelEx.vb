@@ -158,6 +158,7 @@ Public Class LabelEx
         If (Me.BorderStyle <> 0) Then
             e.Graphics.DrawLines(pen, New Point() {New Point(0, bottom - 1), New Point(0, 1), New Point(1, 1), New Point(1, 0), New Point(right - 1, 0)})
             If (Me.BorderStyle = BorderStyle.Fixed3D) Then
+                pen.Dispose()
                 pen = New Pen(SystemColors.ControlLightLight)
             End If
             e.Graphics.DrawLines(pen, New Point() {New Point(right - 1, 1), New Point(right, 1), New Point(right, bottom - 1), New Point(right - 1, bottom - 1), New Point(right - 1, bottom), New Point(1, bottom), New Point(1, bottom - 1)})
@@ -176,8 +177,8 @@ Public Class LabelEx
         If Not Me._onCreate Then Exit Sub
         Me._EventCancel = True
         Me._DefaultColor = (Me.ForeColor = Me.Parent.ForeColor)
+        _LabelColor = Me.ForeColor
         If Me._HoverEffect Then
-            _LabelColor = Me.ForeColor
             If Me._onMouse Then
                 Me.ForeColor = Me._HoverColor
             Else
@@ -253,9 +254,12 @@ Public Class LabelEx
         If Me._AllowClipboard Then
             ' Under visual styles the native label already copies its text on double-click, so
             ' this explicit copy only runs without them.
-            If Not Application.RenderWithVisualStyles Then Clipboard.SetText(Me.Text)
+            ' Clipboard.SetText rejects an empty string, so an empty label copies nothing.
+            If Not Application.RenderWithVisualStyles AndAlso Me.Text <> "" Then Clipboard.SetText(Me.Text)
             Exit Sub
         End If
+        ' Without visual styles nothing was copied, so the clipboard is left as it is.
+        If Not Application.RenderWithVisualStyles Then Exit Sub
         ' Empty saved text means there was no text to restore, so the clipboard is cleared
         ' instead.
         If String.IsNullOrEmpty(_PushClipBoardText) Then

@@ -19,6 +19,14 @@ Public Class LabelExTests
             Clipboard.SetText("before")
             DoubleClick(lbl)
             Assert.Equal("before", Clipboard.GetText())
+            ' An image on the clipboard stays, and an empty label copies nothing.
+            Clipboard.SetImage(New Bitmap(4, 4))
+            DoubleClick(lbl)
+            Assert.True(Clipboard.ContainsImage())
+            lbl.Text = ""
+            lbl.AllowClipboard = True
+            DoubleClick(lbl)
+            Assert.True(Clipboard.ContainsImage())
         End Using
     End Sub
 
@@ -32,6 +40,13 @@ Public Class LabelExTests
             Assert.Equal(Color.Red, lbl.ForeColor)
             GetType(Control).GetMethod("OnMouseLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lbl, {EventArgs.Empty})
             Assert.Equal(Color.Blue, lbl.ForeColor)
+            ' A colour set while HoverEffect is off is the one restored once it is on again.
+            lbl.HoverEffect = False
+            lbl.ForeColor = Color.Green
+            lbl.HoverEffect = True
+            GetType(Control).GetMethod("OnMouseEnter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lbl, {EventArgs.Empty})
+            GetType(Control).GetMethod("OnMouseLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lbl, {EventArgs.Empty})
+            Assert.Equal(Color.Green, lbl.ForeColor)
         End Using
     End Sub
 End Class
