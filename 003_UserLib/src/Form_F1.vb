@@ -177,9 +177,10 @@ Partial Public Class Form_F1
         ElseIf Log_CheckSize >= 65536 Then
             itemTop1 = 4
         Else
-            ' Integer division comes before the log, so in-between sizes fall to a smaller step.
-            ' 16384 \ 4096 = 4 gives index 2, and 10000 \ 4096 = 2 gives index 1.
-            itemTop1 = Convert.ToInt32(Math.Log(Log_CheckSize \ 4096) / Math.Log(2))
+            ' Integer division comes before the log, and the log is rounded down, so in-between
+            ' sizes fall to a smaller step. 16384 \ 4096 = 4 gives index 2, and 12288 \ 4096 = 3
+            ' gives index 1.
+            itemTop1 = Convert.ToInt32(Math.Floor(Math.Log(Log_CheckSize \ 4096) / Math.Log(2)))
         End If
         Cmb_Size.SelectedIndex = itemTop1
 
@@ -284,7 +285,9 @@ Partial Public Class Form_F1
         ' Must be set before ComboBoxFontSetting, which calls AdjustScrolBarWidth.
         _BaseScrollBarWidth = 16
         ' At 120 DPI this gives 1.25.
-        _FontSizeMpf = CreateGraphics.DpiX / 96
+        Using g As Graphics = CreateGraphics()
+            _FontSizeMpf = g.DpiX / 96
+        End Using
         ComboBoxFontSetting()
         Label_L2.FixHeight = Cmb_Size.Height
         Label_L3.FixHeight = Cmb_Leave.Height
@@ -395,6 +398,7 @@ Partial Public Class Form_F1
         g.FillRectangle(actColor, PictureBox1.DisplayRectangle)
         actColor.Dispose()
         g.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = bmp
         ' Hover items are previewed on the buttons right away, before Change is pressed.
         If Cmb_Type.Text.IndexOf("Hover") = 0 Then

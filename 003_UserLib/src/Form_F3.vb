@@ -24,25 +24,20 @@ Partial Public Class Form_F3
     End Sub
 
     Private Sub Me_Load(sender As Object, e As System.EventArgs) Handles Me.Load
-        Dim work As String
-
         Call PreSetForm(Me)
 
         My.Application.ReadWirteModeSetting(Application.CompanyName, Application.ProductName, sender.Name)
         Lbl_FileName.Text = _Fname
 
-        work = My.Application.GetSetting(sender.Name, "082_YPOS", "")
-        If work <> "" Then
-            _BeforeAttributes = _Fattr
-            Chk_R.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_READONLY) > 0
-            Chk_H.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_HIDDEN) > 0
-            Chk_S.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_SYSTEM) > 0
-            ' -1 makes the next tick change take the clearing path in Chk_RHS_CheckedChanged.
-            _BeforeAttributes = -1
-            Btn_Ok.Visible = False
-        Else
-            _BeforeAttributes = -2
-        End If
+        _BeforeAttributes = _Fattr
+        Chk_R.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_READONLY) > 0
+        Chk_H.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_HIDDEN) > 0
+        Chk_S.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_SYSTEM) > 0
+        ' -1 (several items, all three boxes ticked) makes the next tick change take the clearing
+        ' path in Chk_RHS_CheckedChanged. A single item keeps its own bits, so Ok shows only on a
+        ' change.
+        _BeforeAttributes = If(_Fattr = -1, -1, _Fattr And 7)
+        Btn_Ok.Visible = False
 
         ' The height is fixed; the width runs from the design width to the screen width.
         _MinClientWidth = Me.ClientSize.Width

@@ -233,11 +233,13 @@ Partial Public Class Form_Main
                 Else
                     IsReadOnly = False
                 End If
-                If Chk_Make.Checked Then info.CreationTime = d1
-                If Chk_Repl.Checked Then info.LastWriteTime = d2
-                ' Runs only after both setters succeed. If a setter throws, the read-only bit
-                ' stays cleared.
-                If IsReadOnly Then info.IsReadOnly = True
+                Try
+                    If Chk_Make.Checked Then info.CreationTime = d1
+                    If Chk_Repl.Checked Then info.LastWriteTime = d2
+                Finally
+                    ' Runs also when a setter throws, so the read-only bit is never left cleared.
+                    If IsReadOnly Then info.IsReadOnly = True
+                End Try
             End If
             Return 0
         Catch ex As Exception

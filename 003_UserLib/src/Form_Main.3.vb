@@ -458,10 +458,10 @@ Partial Public Class Form_Main
       ' sorted order.
       Array.Sort(_Adjust_MpfValue, 1, _Adjust_MpfValue.Length - 1)
 
-      ' Slot 0 holds the chosen multiplier and must equal one of slots 1 onward. IndexOf returning
-      ' 0 means it matched only itself, so slot 3 of the sorted list is used instead.
+      ' Slot 0 holds the chosen multiplier and must equal one of slots 1 onward. The search starts
+      ' at slot 1, and a value not found there is replaced by slot 3 of the sorted list.
       Length = GetPrivateProfileInt("Adjust", "TimeMpfValue0", _Adjust_MpfValue(0), _ini_File)
-      If (Array.IndexOf(_Adjust_MpfValue, Length) < 1) Then
+      If (Array.IndexOf(_Adjust_MpfValue, Length, 1) < 1) Then
         Length = _Adjust_MpfValue(3)
       End If
       _Adjust_MpfValue(0) = Length

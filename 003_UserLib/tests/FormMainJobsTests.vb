@@ -226,6 +226,42 @@ Public Class FormMainJobsTests
         Assert.Equal(Color.FromName(CType(GetField(Frm, "_AttrColorName"), String())(1)), Frm.ListView.Items(0).SubItems(1).ForeColor)
     End Sub
 
+    ''' <summary>
+    ''' The attributes dialog starts from the item's bits (several items: all three ticked), with Ok
+    ''' hidden until a change; ticking S on a read-only item gives read-only and system.
+    ''' </summary>
+    <Fact>
+    Public Sub AttributeDialog_StartsFromTheAttributes()
+        For Each start As Integer In {1, -1}
+            Dim attr As Integer = start, seen() As Boolean = Nothing
+            Using f As New Form_F3
+                OnDialog(Of Form_F3)(Sub(d)
+                                         seen = {d.Chk_R.Checked, d.Chk_H.Checked, d.Chk_S.Checked, d.Btn_Ok.Visible}
+                                         Invoke(d.Chk_S, "CheckState_Update")    ' as a user tick
+                                         d.DialogResult = DialogResult.OK
+                                     End Sub)
+                f.Show(Frm, "a.txt", attr)
+            End Using
+            Assert.Equal({True, start = -1, start = -1, False}, seen)
+            Assert.Equal(If(start = 1, 5, 0), attr)     ' several items: the first tick clears all three
+        Next
+    End Sub
+
+    ''' <summary>The settings dialog shows log sizes of three and six 4096-blocks as the smaller step.</summary>
+    <Fact>
+    Public Sub SettingsDialog_LogSizeTakesTheSmallerStep()
+        Dim seen As New List(Of Integer)
+        For Each size As Integer In {12288, 24576}
+            SetField(Frm, "_LogFileMaxSize", size)
+            OnDialog(Of Form_F1)(Sub(f)
+                                     seen.Add(f.Cmb_Size.SelectedIndex)
+                                     f.DialogResult = DialogResult.Cancel
+                                 End Sub)
+            Invoke(Frm, "ShowSettings", False)
+        Next
+        Assert.Equal({1, 2}, seen.ToArray())
+    End Sub
+
     ''' <summary>Tree mode 1 adds a dropped folder's files; the R label turns the read-only filter on.</summary>
     <Fact>
     Public Sub ListModes_TreeModeAndAttributeFilter()

@@ -9,14 +9,16 @@ Public Class FormMainStartTests
         Dim frm As New Form_Main
         Dim ini As String = CStr(GetField(frm, "_ini_File"))
         File.WriteAllText(ini, "[Form]" & vbLf & "MessageSound=True" & vbLf & "[Mode]" & vbLf & "TreeMode=2" & vbLf &
-                               "[Log]" & vbLf & "LogFileMaxSize=8192" & vbLf & "[Adjust]" & vbLf & "TimeMpfValue0=200" & vbLf)
+                               "[Log]" & vbLf & "LogFileMaxSize=8192" & vbLf & "[Adjust]" & vbLf & "TimeMpfValue0=150" & vbLf &
+                               "TimeMpfValue1=160" & vbLf)
         Try
             frm.Show()
             Application.DoEvents()
             Assert.True(frm.StripMenu_MsgSound.Checked)
             Assert.Equal(6, frm.Btn_TreeMode.ImageIndex)
             Assert.Equal(8192, GetField(frm, "_LogFileMaxSize"))
-            Assert.Equal(CheckState.Indeterminate, frm.StripMenu_R5.CheckState)
+            ' 150 is a valid step (slot 2 once 160 is sorted in), though it also matches slot 0's default.
+            Assert.Equal(CheckState.Indeterminate, frm.StripMenu_R2.CheckState)
         Finally
             frm.Close()
             frm.Dispose()
