@@ -224,6 +224,7 @@ Public Class NumericTextBox
             If Value < _Minimum OrElse Value < _Value Then
                 Me.Value = Value
             End If
+            SetKeyPressRegStr()
         End Set
     End Property
 
@@ -249,7 +250,11 @@ Public Class NumericTextBox
         End Get
         Set(ByVal value As Boolean)
             _ThousandsSeparator = value
-            ValueTextUpdate()
+            If _Value = 0 AndAlso _DisplayZero = False Then
+                TextBox.Clear()
+            Else
+                ValueTextUpdate()
+            End If
             SetKeyPressRegStr()
         End Set
     End Property
@@ -446,18 +451,23 @@ Public Class NumericTextBox
         path.AddRectangle(New Rectangle(1, 0, iWidth - 2, 1))
         path.AddRectangle(New Rectangle(0, 1, iWidth, iHeight - 2))
         path.AddRectangle(New Rectangle(1, iHeight - 1, iWidth - 2, 1))
+        If Region IsNot Nothing Then Region.Dispose()
         Region = New Region(path)
         bitmap = New Bitmap(iWidth, iHeight)
         g = Graphics.FromImage(bitmap)
-        g.DrawRectangle(New Pen(SystemColors.ControlLightLight), 1, 1, iWidth - 3, iHeight - 3)
-        g.DrawLines(New Pen(SystemColors.ControlDark), _FramePoint)
-        ' A clone is shown because the drawing bitmap is disposed below.
+        g.DrawRectangle(SystemPens.ControlLightLight, 1, 1, iWidth - 3, iHeight - 3)
+        g.DrawLines(SystemPens.ControlDark, _FramePoint)
+        ' A clone is shown because the drawing bitmap is disposed below. The previous frame's
+        ' image, regions and first path are disposed as they are replaced.
+        If Frame.Image IsNot Nothing Then Frame.Image.Dispose()
         Frame.Image = DirectCast(bitmap.Clone, Image)
+        path.Dispose()
         path = New GraphicsPath
         ' The two rectangles overlap in alternate fill mode, so the inner one is excluded. The
         ' result is a 2-pixel ring, and the TextBox behind it shows through the middle.
         path.AddRectangle(New Rectangle(0, 0, iWidth, iHeight))
         path.AddRectangle(New Rectangle(2, 2, iWidth - 4, iHeight - 4))
+        If Frame.Region IsNot Nothing Then Frame.Region.Dispose()
         Frame.Region = New Region(path)
         path.Dispose()
         g.Dispose()

@@ -40,4 +40,16 @@ Public Class NumericTextBoxTests
         Next
         Assert.Equal({True, False, False, False}, refused.ToArray())
     End Sub
+
+    ''' <summary>Turning the separator on at 0 keeps zero as empty text; a negative Maximum over
+    ''' Minimum 0 drags Minimum below 0, and the minus sign then passes.</summary>
+    <Fact>
+    Public Sub Setters_KeepZeroEmptyAndLetMinusThrough()
+        Dim num As New NumericTextBox With {.ThousandsSeparator = True}
+        Assert.Equal("", num.Text)
+        num.Maximum = -5
+        Dim e As New KeyPressEventArgs("-"c)
+        Invoke(num, "TextBox_KeyPress", num.Controls("TextBox"), e)
+        Assert.False(e.Handled)
+    End Sub
 End Class
