@@ -58,8 +58,8 @@ Public Class WinMessage
     Private Structure MSG
         Dim hwnd As IntPtr
         Dim message As Integer
-        Dim wParam As Integer
-        Dim lParam As Integer
+        Dim wParam As IntPtr
+        Dim lParam As IntPtr
         Dim time As Integer
         Dim pt As POINTAPI
     End Structure

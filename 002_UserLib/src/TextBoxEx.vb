@@ -51,7 +51,7 @@ Public Class TextBoxEx
     Private _FramePoint() As Point
     ''' <summary>
     ''' Height kept when Multiline is turned off, so it can be applied again when it is turned back
-    ''' on.
+    ''' on. 0 until then, and the first turn on keeps the height as it is.
     ''' </summary>
     Private _MultilineHeight As Integer
 #End Region
@@ -146,7 +146,7 @@ Public Class TextBoxEx
             ' Before creation, the height is fitted by OnCreateControl instead.
             If (_onCreate) Then
                 If (Value) Then
-                    If (Height <> _MultilineHeight) Then Height = _MultilineHeight
+                    If (_MultilineHeight > 0 AndAlso Height <> _MultilineHeight) Then Height = _MultilineHeight
                 Else
                     ' Single-line height is the font height plus both borders, for example 12 + 6
                     ' = 18.
@@ -334,13 +334,16 @@ Public Class TextBoxEx
 
         ' Inner light line one pixel inside the dark outline. A width of FrameWidth - 3 ends it at
         ' x = FrameWidth - 2.
-        g.DrawRectangle(New Pen(SystemColors.ControlLightLight), 1, 1, FrameWidth - 3, FrameHeight - 3)
-        g.DrawLines(New Pen(SystemColors.ControlDark), _FramePoint)
+        g.DrawRectangle(SystemPens.ControlLightLight, 1, 1, FrameWidth - 3, FrameHeight - 3)
+        g.DrawLines(SystemPens.ControlDark, _FramePoint)
         ' A copy is handed to the PictureBox because bmp is disposed below.
+        Dim oldImage As Image = Frame.Image
         Frame.Image = CType(bmp.Clone(), Image)
+        If (oldImage IsNot Nothing) Then oldImage.Dispose()
 
         ' With the path's default alternate fill, the inner rectangle becomes a hole. The frame
         ' keeps only a 2-pixel ring, and the TextBox shows through inside it.
+        FrameDraw.Dispose()
         FrameDraw = New System.Drawing.Drawing2D.GraphicsPath()
         FrameDraw.AddRectangle(New Rectangle(0, 0, FrameWidth, FrameHeight))
         FrameDraw.AddRectangle(New Rectangle(2, 2, FrameWidth - 4, FrameHeight - 4))

@@ -23,4 +23,25 @@ Public Class TextBoxExTests
             Assert.Equal(1, raised)
         End Using
     End Sub
+
+    ''' <summary>Multiline turned on for the first time on a shown box keeps the box's height.</summary>
+    <Fact>
+    Public Sub Multiline_FirstTurnedOn_KeepsHeight()
+        Dim txt As New TextBoxEx With {.Width = 120}
+        Using frm As New Form
+            frm.Controls.Add(txt)
+            frm.Show()
+            Dim h As Integer = txt.Height
+            txt.Multiline = True
+            Assert.Equal(h, txt.Height)
+        End Using
+    End Sub
+
+    ''' <summary>The message record handed to PeekMessage is as large as the native MSG of the
+    ''' process (28 bytes in 32-bit, 48 in 64-bit), so the call writes inside it.</summary>
+    <Fact>
+    Public Sub WinMessage_MsgFitsNativeRecord()
+        Dim msg As Type = GetType(WinMessage).GetNestedType("MSG", Reflection.BindingFlags.NonPublic)
+        Assert.Equal(If(IntPtr.Size = 8, 48, 28), Runtime.InteropServices.Marshal.SizeOf(msg))
+    End Sub
 End Class
