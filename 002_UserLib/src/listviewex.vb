@@ -206,6 +206,7 @@ Public Class ListViewEx
             ' Undefined order values become Ascending.
             If Not [Enum].IsDefined(GetType(ListViewEx.SortOrder), order) Then order = ListViewEx.SortOrder.Ascending
             _MarkerIndex = column
+            If _SortingState.Length < Columns.Count Then ReDim Preserve _SortingState(Columns.Count - 1)
             _SortingState(column) = order
             ' Assigning a comparer sorts the rows at once. Clearing it right after means rows
             ' added later are not placed by this comparer.
@@ -335,7 +336,7 @@ Public Class ListViewEx
     End Sub
     Protected Overrides Sub OnCreateControl()
         ' One entry per column present when the control is created; with no columns the array is
-        ' empty.
+        ' empty. A column added later gets its entry on its first click or MarkerSet.
         _SortingState = New ListViewEx.SortOrder(Columns.Count - 1) {}
         _EventCancelFlag = False
         MyBase.OnCreateControl()
@@ -358,6 +359,7 @@ Public Class ListViewEx
         If Items.Count = 0 Then Return
 
         '-- ソート --'
+        If _SortingState.Length < Columns.Count Then ReDim Preserve _SortingState(Columns.Count - 1)
         If e.Column = _MarkerIndex Then _SortingState(e.Column) = (_SortingState(e.Column) Xor ListViewEx.SortOrder.Descending)
         ListViewItemSorter = New ListViewItemComparer(e.Column, _SortingState(e.Column))
         ListViewItemSorter = Nothing
@@ -403,21 +405,22 @@ Public Class ListViewEx
                     '-- Width を超える場合場合 --'
                     If _LabelDrawingMode = ListViewEx.DrawMode.Detail Then
                         Dim vw As Int32 = h * 2
-                        ' Grows the label one character at a time until its ink width reaches the
-                        ' space left. Every step renders a bitmap.
+                        ' Grows the label one character at a time until its ink width with "..."
+                        ' reaches the space left. Every step renders a bitmap.
                         For i As Int32 = 1 To text.Length
                             Dim subText As String = text.Substring(0, i)
-                            Dim resultW As Int32 = GetMeasureTextWidth(subText, Me.Font)
+                            Dim resultW As Int32 = GetMeasureTextWidth(subText + _EllipsisTxt, Me.Font)
                             If resultW < _PossibleWidth Then
                                 vw = vw + h
                                 _DrawStringWidth = resultW
                             Else
                                 _DrawStringWidth = _PossibleWidth
-                                ' A single character or an exact fit is kept as is. Otherwise the
-                                ' last character is dropped and "..." appended, and drawing is
-                                ' clipped to _PossibleWidth.
+                                ' An exact fit keeps "..." after this character, and a single
+                                ' character that does not fit is kept alone. Otherwise the last
+                                ' character is dropped and "..." appended, and drawing is clipped
+                                ' to _PossibleWidth.
                                 If resultW = _PossibleWidth OrElse i = 1 Then
-                                    text = subText
+                                    text = If(resultW = _PossibleWidth, subText + _EllipsisTxt, subText)
                                 Else
                                     text = subText.Substring(0, i - 1) + _EllipsisTxt
                                 End If
@@ -500,10 +503,10 @@ Public Class ListViewEx
                 '-- Border --'
                 Dim outPts As Point() = {New Point(x, height - 1), New Point(ew, height - 1), New Point(ew, 0)}
                 e.Graphics.FillRectangle(backBrush, e.Bounds)
-                e.Graphics.DrawLines(New Pen(SystemColors.ControlDarkDark), outPts)
+                e.Graphics.DrawLines(SystemPens.ControlDarkDark, outPts)
                 If (e.State And ListViewItemStates.Selected) = ListViewItemStates.Selected Then
                     outPts = {New Point(x, height - 2), New Point(x, -1), New Point(ew - 1, -1)}
-                    e.Graphics.DrawLines(New Pen(SystemColors.ControlDark), outPts)
+                    e.Graphics.DrawLines(SystemPens.ControlDark, outPts)
                     '-- テキスト --'
                     If _DrawStringWidth >= _MinDrawTextWidth Then
                         ' Selected state draws a sunken edge and shifts the text one pixel right
@@ -512,9 +515,9 @@ Public Class ListViewEx
                     End If
                 Else
                     outPts = {New Point(x, height - 2), New Point(x, 0), New Point(ew - 2, 0)}
-                    e.Graphics.DrawLines(New Pen(SystemColors.ControlLightLight), outPts)
+                    e.Graphics.DrawLines(SystemPens.ControlLightLight, outPts)
                     outPts = {New Point(x + 1, height - 2), New Point(ew - 1, height - 2), New Point(ew - 1, 1)}
-                    e.Graphics.DrawLines(New Pen(SystemColors.ControlDark), outPts)
+                    e.Graphics.DrawLines(SystemPens.ControlDark, outPts)
                     '-- テキスト --'
                     If _DrawStringWidth >= _MinDrawTextWidth Then
                         TextRenderer.DrawText(e.Graphics, text, Me.Font, New Rectangle(x + _L_offset, ty, _DrawStringWidth, h), labelColor, _DrawTextFormatFlags)
@@ -527,7 +530,7 @@ Public Class ListViewEx
                 If (e.State And ListViewItemStates.Selected) = ListViewItemStates.Selected Then
                     '-- Border --'
                     If Not _OsType Then
-                        e.Graphics.DrawRectangle(New Pen(New SolidBrush(SystemColors.ControlDark), 1), New Rectangle(x, y, w - 1, height - 2))
+                        e.Graphics.DrawRectangle(SystemPens.ControlDark, New Rectangle(x, y, w - 1, height - 2))
                     End If
                     '-- テキスト --'
                     If _DrawStringWidth >= _MinDrawTextWidth Then
@@ -541,7 +544,7 @@ Public Class ListViewEx
                 End If
                 '-- Border --'
                 If _OsType Then
-                    e.Graphics.DrawLines(New Pen(SystemColors.ControlLight), New Point() {New Point(x, height - 1), New Point(x + w - 1, height - 1)})
+                    e.Graphics.DrawLines(SystemPens.ControlLight, New Point() {New Point(x, height - 1), New Point(x + w - 1, height - 1)})
                 End If
             End If
 
@@ -564,7 +567,7 @@ Public Class ListViewEx
                 Else
                     pol = {New Point(px, intGap), New Point(px + _Arrow_Width \ 2, intGap + _ArrowHeight), New Point(px + _Arrow_Width, intGap)}
                 End If
-                e.Graphics.FillPolygon(New SolidBrush(SystemColors.GrayText), pol, Drawing2D.FillMode.Winding)
+                e.Graphics.FillPolygon(SystemBrushes.GrayText, pol, Drawing2D.FillMode.Winding)
             End If
         End With
 
@@ -646,14 +649,14 @@ Friend Class ListViewItemComparer
     End Sub
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Int32 Implements IComparer.Compare
         ' Get the SubItems of each item.
-        Dim itemx As String = CType(x, ListViewItem).SubItems(Column).Text
-        Dim itemy As String = CType(y, ListViewItem).SubItems(Column).Text
+        Dim itemx As String = If(Column < CType(x, ListViewItem).SubItems.Count, CType(x, ListViewItem).SubItems(Column).Text, "")
+        Dim itemy As String = If(Column < CType(y, ListViewItem).SubItems.Count, CType(y, ListViewItem).SubItems(Column).Text, "")
 
         ' Compare the two items and return the results.
         Dim currResult As Int32 = String.Compare(itemx, itemy)
 
-        ' Plain String.Compare on the text, so "10" sorts before "9". Every item needs a sub item
-        ' at Column.
+        ' Plain String.Compare on the text, so "10" sorts before "9". An item without a sub item
+        ' at Column sorts as an empty text.
         If Order = ListViewEx.SortOrder.Descending Then currResult = -currResult
 
         Return currResult

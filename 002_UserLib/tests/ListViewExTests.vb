@@ -47,4 +47,26 @@ Public Class ListViewExTests
             Assert.False(raised)
         End Using
     End Sub
+
+    ''' <summary>A column added after the list is shown sorts and takes the marker on a header
+    ''' click and through MarkerSet; a row without a sub item there sorts as an empty text.</summary>
+    <Fact>
+    Public Sub HeaderClick_ColumnAddedLater_RowWithoutSubItem()
+        Dim lsv As ListViewEx = NewList()
+        lsv.Items.Add(New ListViewItem({"b", ".txt", "2"}))
+        lsv.Items.Add(New ListViewItem({"a", ".vb", "1"}))
+        lsv.Items.Add(New ListViewItem("c"))
+        Using frm As New Form
+            frm.Controls.Add(lsv)
+            frm.Show()
+            lsv.Columns.Add("サイズ", 60)
+            Invoke(lsv, "OnColumnClick", New ColumnClickEventArgs(2))
+            Assert.Equal({"c", "a", "b"}, Names(lsv))
+            Assert.Equal(2, lsv.MarkerIndex)
+            lsv.MarkerSet(2, ListViewEx.SortOrder.Descending)
+            Assert.Equal({"b", "a", "c"}, Names(lsv))
+            Invoke(lsv, "OnColumnClick", New ColumnClickEventArgs(1))
+            Assert.Equal({"c", "b", "a"}, Names(lsv))
+        End Using
+    End Sub
 End Class
