@@ -248,7 +248,11 @@ Partial Class FlatProgressBar
             ' Paints at once instead of queuing an Invalidate, so the bar changes even while the
             ' caller keeps the UI thread busy. Nothing is drawn until the control has been
             ' created, because the border points and Region do not exist before that.
-            If _onCreate Then Me.OnPaint(New PaintEventArgs(Me.CreateGraphics, Me.Bounds))
+            If _onCreate Then
+                Using g As Graphics = Me.CreateGraphics
+                    Me.OnPaint(New PaintEventArgs(g, Me.Bounds))
+                End Using
+            End If
         End Set
     End Property
     Private _Value As Integer
@@ -474,7 +478,9 @@ Partial Class FlatProgressBar
         ' Parent must be set here. The outer frame is painted in the parent's colour when the two
         ' colours differ.
         If Me.Parent.BackColor <> Me.BackColor Then '背景描画
-            e.Graphics.DrawRectangle(New Pen(Me.Parent.BackColor), 0, 0, maxWidth, height)
+            Using pen_Parent As New Pen(Me.Parent.BackColor)
+                e.Graphics.DrawRectangle(pen_Parent, 0, 0, maxWidth, height)
+            End Using
         End If
 
         Dim x, y As Integer '開始座標
@@ -506,14 +512,16 @@ Partial Class FlatProgressBar
             Case Else
                 ' Without a border, the outer columns take the bar or back colour, so the bar
                 ' seems to reach the edge.
-                If Me._Value = Me._Maximum Then
-                    e.Graphics.DrawRectangle(New Pen(_cl_Dark1), 0, 1, maxWidth, height - 2)
-                ElseIf Me._Value = Me._Minimum Then
-                    e.Graphics.DrawRectangle(New Pen(Me.BackColor), 0, 1, maxWidth, height - 2)
-                Else
-                    e.Graphics.DrawLine(New Pen(_cl_Dark1), 0, 1, 0, height - 1)
-                    e.Graphics.DrawLine(New Pen(Me.BackColor), maxWidth, 1, maxWidth, height - 1)
-                End If
+                Using pen_Dark1 As New Pen(_cl_Dark1), pen_Back As New Pen(Me.BackColor)
+                    If Me._Value = Me._Maximum Then
+                        e.Graphics.DrawRectangle(pen_Dark1, 0, 1, maxWidth, height - 2)
+                    ElseIf Me._Value = Me._Minimum Then
+                        e.Graphics.DrawRectangle(pen_Back, 0, 1, maxWidth, height - 2)
+                    Else
+                        e.Graphics.DrawLine(pen_Dark1, 0, 1, 0, height - 1)
+                        e.Graphics.DrawLine(pen_Back, maxWidth, 1, maxWidth, height - 1)
+                    End If
+                End Using
 
                 maxWidth -= 1
                 height += 1
@@ -555,7 +563,9 @@ Partial Class FlatProgressBar
         ' always draws the full bar.
         If valMax = 0 OrElse Me._Value <> Me._Minimum Then
             If Me.GradationEffect = Gradation.None Then
-                e.Graphics.FillRectangle(New SolidBrush(Me.ForeColor), New Rectangle(x, y, valueWidth, height))
+                Using br As New SolidBrush(Me.ForeColor)
+                    e.Graphics.FillRectangle(br, New Rectangle(x, y, valueWidth, height))
+                End Using
             Else
                 lgBrush_Value.InterpolationColors = cb_Value
                 e.Graphics.FillRectangle(lgBrush_Value, New Rectangle(x, y, valueWidth, height))
@@ -565,7 +575,9 @@ Partial Class FlatProgressBar
         ' Whatever is right of the bar is filled with BackColor. This covers the old bar when the
         ' value drops, since the direct paint from the Value setter draws over the previous image.
         If Me._Value <> Me._Maximum Then
-            e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), New Rectangle(valueWidth + x, y, maxWidth - valueWidth, height))
+            Using br As New SolidBrush(Me.BackColor)
+                e.Graphics.FillRectangle(br, New Rectangle(valueWidth + x, y, maxWidth - valueWidth, height))
+            End Using
         End If
 
         lgBrush_Value.Dispose()

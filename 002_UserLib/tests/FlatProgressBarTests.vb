@@ -23,4 +23,25 @@ Public Class FlatProgressBarTests
         bar.Minimum = 70
         Assert.Equal(New Integer() {70, 70, 70}, New Integer() {bar.Minimum, bar.Maximum, bar.Value})
     End Sub
+
+    ''' <summary>The Graphics that a Value change paints with is released once it has painted.</summary>
+    <Fact>
+    Public Sub Value_ReleasesPaintGraphics()
+        Dim bar As New PaintSpy
+        Using frm As New Form
+            frm.Controls.Add(bar)
+            frm.Show()
+            bar.Value = 30
+            Assert.Throws(Of ArgumentException)(Function() bar.Painted.ClipBounds)
+        End Using
+    End Sub
+
+    Private Class PaintSpy
+        Inherits FlatProgressBar
+        Public Painted As Graphics
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Painted = e.Graphics
+            MyBase.OnPaint(e)
+        End Sub
+    End Class
 End Class
