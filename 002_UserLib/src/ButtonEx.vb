@@ -147,7 +147,9 @@ Public Class ButtonEx
         Else
             w = Me.Width - _InternaldPadding
             h = Me.Height - _InternaldPadding
-            e.Graphics.FillRectangle(New SolidBrush(_cl_Highlight0), New Rectangle(2, 2, w, h))
+            Dim brush_Back As New SolidBrush(_cl_Highlight0)
+            e.Graphics.FillRectangle(brush_Back, New Rectangle(2, 2, w, h))
+            brush_Back.Dispose()
             pen_Border = New Pen(_cl_Shadow0)
             pen_Base = pen_Border
             pen_OutLight = New Pen(_cl_Highlight2)
@@ -297,6 +299,9 @@ Public Class ButtonEx
 
     <DebuggerStepThrough()> _
     Private Sub SetGradationImage()
+        '前回の画像の解放。
+        If Not _BackImage(0) Is Nothing Then _BackImage(0).Dispose()
+        If Not _BackImage(1) Is Nothing Then _BackImage(1).Dispose()
         '最小サイズを考慮。
         If Me.Width <= 4 OrElse Me.Height <= 4 Then
             _BackImage(0) = Nothing
@@ -321,7 +326,9 @@ Public Class ButtonEx
 
         '背景色をつけた長方形を描く。
         If _GradationEffect = Gradation.None Then
-            g.FillRectangle(New SolidBrush(Me.BackColor), rect)
+            Dim brush_Back As New SolidBrush(Me.BackColor)
+            g.FillRectangle(brush_Back, rect)
+            brush_Back.Dispose()
             _BackImage(0) = CType(bitmap.Clone, Image)
         Else
             If _GradationEffect = Gradation.Simple Then
@@ -422,8 +429,8 @@ Public Class ButtonEx
     <DebuggerStepThrough()> _
     Private Sub SetAutoTextAdjust()
         '高さを考慮し、且つTextAlignプロパティを利用して太字約物画素記録で上下移動幅を決定
-        Dim w As Integer = Me.Width - Padding.Horizontal - _InternaldPadding
-        Dim h As Integer = Me.Height - Padding.Vertical - _InternaldPadding
+        Dim w As Integer = Me.Width - _TextPadding.Horizontal - _InternaldPadding
+        Dim h As Integer = Me.Height - _TextPadding.Vertical - _InternaldPadding
         ' Only middle alignments are measured, and only when at least one font line fits and the
         ' width is more than 1. In every other case, the shift is 0.
         If ((Me.TextAlign And (ContentAlignment.MiddleCenter Or ContentAlignment.MiddleLeft _
@@ -659,7 +666,7 @@ Public Class ButtonEx
             If value.Right < 0 Then value.Right = 0
             If value.Bottom < 0 Then value.Bottom = 0
             _TextPadding = value
-            If _onCreate Then Me.Invalidate()
+            If _onCreate Then SetAutoTextAdjust() : Me.Invalidate()
         End Set
     End Property
     Private _TextPadding As Padding
@@ -712,7 +719,9 @@ Public Class ButtonEx
                 ' at once.
                 If Me.ClientRectangle.Contains(Me.PointToClient(Windows.Forms.Cursor.Position)) Then
                     _onMouse = True
-                    OnPaint(New PaintEventArgs(Me.CreateGraphics, Me.Bounds))
+                    Dim g As Graphics = Me.CreateGraphics
+                    OnPaint(New PaintEventArgs(g, Me.Bounds))
+                    g.Dispose()
                     Me.OnMouseMove(New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0))
                 End If
             End If

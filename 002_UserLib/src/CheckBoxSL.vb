@@ -936,6 +936,7 @@ Public Class CheckBoxSL
             _Draw_MarkBoxSize = _Base_MarkBoxSize
             _DrawFocusBoxSize = _BaseFocusBoxSize
         End If
+        If Not _MarkFont Is Nothing Then _MarkFont.Dispose()
         _MarkFont = New Font(_MarkFontName, _MarkFontSize, _MarkFontStyle)
 
     End Sub
@@ -992,7 +993,9 @@ Public Class CheckBoxSL
         End If
         ' Runs once. The first call measures the DPI factor, for example 120 dpi / 96 = 1.25.
         ' Later calls only forward to the base.
-        _FontSizeMpf = Me.CreateGraphics.DpiX / 96
+        Dim g As Graphics = Me.CreateGraphics
+        _FontSizeMpf = g.DpiX / 96
+        g.Dispose()
         ' 1.333334 is roughly 96 / 72 pixels per point at 100 %. A 9 pt font at 120 dpi gives 9 *
         ' 1.25 * 1.333334 = about 15 px.
         _FontSizeInPointsMpf = _FontSizeMpf * 1.333334F
@@ -1171,7 +1174,9 @@ Public Class CheckBoxSL
 
         If _FlatStyle = Windows.Forms.FlatStyle.Standard Then
             If _onFocus AndAlso _ShowFocusRect Then
-                e.Graphics.DrawRectangle(New Pen(_HoverColor, 1), MarkDrawPointOriginX, MarkDrawPointOriginY, _DrawFocusBoxSize - 1, _DrawFocusBoxSize - 1)
+                Dim FocusPenObj As New Pen(_HoverColor, 1)
+                e.Graphics.DrawRectangle(FocusPenObj, MarkDrawPointOriginX, MarkDrawPointOriginY, _DrawFocusBoxSize - 1, _DrawFocusBoxSize - 1)
+                FocusPenObj.Dispose()
             End If
         Else
             If _FlatStyle = Windows.Forms.FlatStyle.Flat Then
@@ -1195,9 +1200,9 @@ Public Class CheckBoxSL
                 Dim drawOffset As Integer = Convert.ToInt32(Not _onFocus)
                 If _onMouse Then
 
-                    e.Graphics.DrawLines(New Pen(SystemColors.ControlDark), New Point() {New Point(MarkDrawPointOriginX, MarkDrawPointOriginY + _Draw_MarkBoxSize), New Point(MarkDrawPointOriginX, MarkDrawPointOriginY), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize - 1, MarkDrawPointOriginY)})
-                    e.Graphics.DrawLines(New Pen(SystemColors.Control), New Point() {New Point(MarkDrawPointOriginX + 1, MarkDrawPointOriginY + _Draw_MarkBoxSize - 1), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize - 1, MarkDrawPointOriginY + _Draw_MarkBoxSize - 1), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize - 1, MarkDrawPointOriginY + 1)})
-                    e.Graphics.DrawLines(New Pen(SystemColors.ControlLightLight), New Point() {New Point(MarkDrawPointOriginX + drawOffset, MarkDrawPointOriginY + _Draw_MarkBoxSize), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize, MarkDrawPointOriginY + _Draw_MarkBoxSize), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize, MarkDrawPointOriginY)})
+                    e.Graphics.DrawLines(SystemPens.ControlDark, New Point() {New Point(MarkDrawPointOriginX, MarkDrawPointOriginY + _Draw_MarkBoxSize), New Point(MarkDrawPointOriginX, MarkDrawPointOriginY), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize - 1, MarkDrawPointOriginY)})
+                    e.Graphics.DrawLines(SystemPens.Control, New Point() {New Point(MarkDrawPointOriginX + 1, MarkDrawPointOriginY + _Draw_MarkBoxSize - 1), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize - 1, MarkDrawPointOriginY + _Draw_MarkBoxSize - 1), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize - 1, MarkDrawPointOriginY + 1)})
+                    e.Graphics.DrawLines(SystemPens.ControlLightLight, New Point() {New Point(MarkDrawPointOriginX + drawOffset, MarkDrawPointOriginY + _Draw_MarkBoxSize), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize, MarkDrawPointOriginY + _Draw_MarkBoxSize), New Point(MarkDrawPointOriginX + _Draw_MarkBoxSize, MarkDrawPointOriginY)})
 
                 Else
                     e.Graphics.DrawRectangle(MarkPenObj, New Rectangle(MarkDrawPointOriginX, MarkDrawPointOriginY, _Draw_MarkBoxSize - 1, _Draw_MarkBoxSize - 1))
@@ -1363,7 +1368,7 @@ Public Class CheckBoxSL
     End Sub
     <DebuggerStepThrough()> _
     Private Sub Me_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
-        ' _onFocus is updated only while ShowFocusRect is True. Turning ShowFocusRect on while the
+        ' _onFocus is set only while ShowFocusRect is True. Turning ShowFocusRect on while the
         ' control already has focus shows no frame until focus re-enters.
         If _ShowFocusRect Then
             _onFocus = True
@@ -1372,8 +1377,8 @@ Public Class CheckBoxSL
     End Sub
     <DebuggerStepThrough()> _
     Private Sub Me_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Leave
+        _onFocus = False
         If _ShowFocusRect Then
-            _onFocus = False
             Invalidate()
         End If
     End Sub

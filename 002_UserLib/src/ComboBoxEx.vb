@@ -47,12 +47,15 @@ Public Class ComboBoxEx
 
 			Dim bmp As New Bitmap(bw, bh)
 			Dim g As Graphics = Graphics.FromImage(bmp)
-			g.DrawRectangle(New Pen(SystemColors.ControlLightLight), 1, 1, bw - 3, bh - 3)
-			g.DrawLines(New Pen(SystemColors.ControlDark), _FramePoint)
+			g.DrawRectangle(SystemPens.ControlLightLight, 1, 1, bw - 3, bh - 3)
+			g.DrawLines(SystemPens.ControlDark, _FramePoint)
+			Dim oldImage As Image = Frame.Image
 			Frame.Image = CType(bmp.Clone, Image)
+			If Not oldImage Is Nothing Then oldImage.Dispose()
 
 			' With the default alternate fill, the inner rectangle becomes a hole, so Frame covers
 			' only a two-pixel ring and the combo box stays usable inside.
+			gp.Dispose()
 			gp = New GraphicsPath()
 			gp.AddRectangle(New Rectangle(0, 0, bw, bh))
 			gp.AddRectangle(New Rectangle(2, 2, bw - 4, bh - 4))

@@ -111,6 +111,7 @@ Partial Public Class DateTimePickerEx
 	End Function
 	Private Sub ResetCalendarFont()
 		_Set_CalendarFont = False
+		DateTimePicker.CalendarFont = Nothing
 		_CalendarFont = Me.Font
 	End Sub
 
@@ -192,10 +193,13 @@ DefaultValue(System.Windows.Forms.DateTimePickerFormat.Long)> _
 
 			Dim bmp As New Bitmap(bw, bh)
 			Dim g As Graphics = Graphics.FromImage(bmp)
-			g.DrawRectangle(New Pen(SystemColors.ControlLightLight), 1, 1, bw - 3, bh - 3)
-			g.DrawLines(New Pen(SystemColors.ControlDark), _FramePoint)
+			g.DrawRectangle(SystemPens.ControlLightLight, 1, 1, bw - 3, bh - 3)
+			g.DrawLines(SystemPens.ControlDark, _FramePoint)
+			Dim oldImage As Image = Frame.Image
 			Frame.Image = CType(bmp.Clone, Image)
+			If Not oldImage Is Nothing Then oldImage.Dispose()
 
+			gp.Dispose()
 			gp = New GraphicsPath()
 			gp.AddRectangle(New Rectangle(0, 0, bw, bh))
 			gp.AddRectangle(New Rectangle(2, 2, bw - 4, bh - 4))

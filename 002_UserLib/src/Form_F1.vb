@@ -303,7 +303,9 @@ Public Class Form_F1
         ' Needs an owner form, which Show passes to ShowDialog.
         Me.Font = Me.Owner.Font
         Me._BaseScrollBarWidth = 16
-        Me._FontSizeMpf = CreateGraphics.DpiX / 96.0F   '描画環境のdpi（既定値96）
+        Dim G As Graphics = CreateGraphics
+        Me._FontSizeMpf = G.DpiX / 96.0F   '描画環境のdpi（既定値96）
+        G.Dispose()
         '
         Me.ComboBoxFontSetting()
         ' Comes after ComboBoxFontSetting, since the combo heights follow the fonts set there.
@@ -468,7 +470,9 @@ Public Class Form_F1
         G.FillRectangle(Brush, PictureBox1.DisplayRectangle)
         Brush.Dispose()
         G.Dispose()
+        Dim OldImage As Image = Me.PictureBox1.Image
         Me.PictureBox1.Image = BMP
+        If Not OldImage Is Nothing Then OldImage.Dispose()
         'Hoverの場合は色を変える
         If Me.Cmb_Type.Text.IndexOf("Hover") = 0 Then
             Color = Color.FromName(Me.Cmb_Name.Text)

@@ -665,7 +665,9 @@ Public Class HorizontalTrackBar
             pn_Dark = New Pen(_pn_Dark.Color)
             pn_Light = New Pen(_pn_Light.Color)
 
-            g.FillRectangle(New SolidBrush(_pn_Standard.Color), tmp_rect)
+            Dim br_Fill As New SolidBrush(_pn_Standard.Color)
+            g.FillRectangle(br_Fill, tmp_rect)
+            br_Fill.Dispose()
         End If
 
         ' Order matters: where lines share pixels the later one wins, so the light line overlays
@@ -675,7 +677,9 @@ Public Class HorizontalTrackBar
         g.DrawLines(pn_Light, _pt_LightLine)       '明色 (DrawLines(): 最後に始点へ戻らない)
 
         ' The PictureBox gets a copy, so bmp can be disposed below.
+        Dim img_Old As Image = Pic_Slider.Image
         Pic_Slider.Image = bmp.Clone
+        If Not img_Old Is Nothing Then img_Old.Dispose()
 
         pn_Contours.Dispose()
         pn_Dark.Dispose()

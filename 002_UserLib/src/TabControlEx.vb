@@ -139,14 +139,18 @@ Imports System.Drawing.Drawing2D
                         ' The index is reset before the redraw so the previous tab is painted
                         ' without the hover colours.
                         _Tab_onMouseIndex = -1
-                        Me_DrawItem(Me, New DrawItemEventArgs(CreateGraphics, Font, _TabBounds(m), m, d))
+                        Dim gm As Graphics = CreateGraphics
+                        Me_DrawItem(Me, New DrawItemEventArgs(gm, Font, _TabBounds(m), m, d))
+                        gm.Dispose()
                     End If
                 Else
                     _Tab_onMouse = True
                 End If
                 Dim ds As DrawItemState = CType(Convert.ToInt32(i = Me.SelectedIndex), DrawItemState)
                 _Tab_onMouseIndex = i
-                Me_DrawItem(Me, New DrawItemEventArgs(Me.CreateGraphics, Me.Font, _TabBounds(i), i, ds))
+                Dim g As Graphics = Me.CreateGraphics
+                Me_DrawItem(Me, New DrawItemEventArgs(g, Me.Font, _TabBounds(i), i, ds))
+                g.Dispose()
                 Exit For
             End If
         Next i
@@ -156,7 +160,9 @@ Imports System.Drawing.Drawing2D
             Dim d As DrawItemState = CType(Convert.ToInt32(_Tab_onMouseIndex = Me.SelectedIndex), DrawItemState)
             Dim i As Integer = _Tab_onMouseIndex
             _Tab_onMouseIndex = -1
-            Me_DrawItem(Me, New DrawItemEventArgs(Me.CreateGraphics, Me.Font, _TabBounds(i), i, d))
+            Dim g As Graphics = Me.CreateGraphics
+            Me_DrawItem(Me, New DrawItemEventArgs(g, Me.Font, _TabBounds(i), i, d))
+            g.Dispose()
         End If
         _Tab_onMouse = False
     End Sub
@@ -194,7 +200,7 @@ Imports System.Drawing.Drawing2D
         Dim bline As Rectangle, br1 As Rectangle, ee As Rectangle
         Dim cl As Color, isline As Boolean
         Dim cb As New ColorBlend
-        Dim b1 As LinearGradientBrush, lgm As LinearGradientMode, b2 As Brush, sf As StringFormat, first As Boolean
+        Dim b1 As LinearGradientBrush, lgm As LinearGradientMode, b2 As Brush, sf As StringFormat, first As Boolean, pn As Pen
 
         If Not Me.DesignMode Then
             ' This indexes _TabBounds by tab index, so the list must hold at least TabCount
@@ -218,7 +224,7 @@ Imports System.Drawing.Drawing2D
                     bline = New Rectangle(x, y + 1, 1, h - 4)
             End Select
             ' This erases the edge between the selected tab and its page with the control colour.
-            e.Graphics.DrawRectangle(New Pen(SystemColors.Control), bline)
+            e.Graphics.DrawRectangle(SystemPens.Control, bline)
 
             'コントロールの背景色に近い適当な色の罫線を引く
             '選択されているタブの一つ左隣のタブの罫線を消す
@@ -308,7 +314,9 @@ Imports System.Drawing.Drawing2D
                 End If
             End If
 
-            e.Graphics.DrawRectangle(New Pen(tc.TabPages(e.Index).BackColor), bline)
+            pn = New Pen(tc.TabPages(e.Index).BackColor)
+            e.Graphics.DrawRectangle(pn, bline)
+            pn.Dispose()
 
             ' The selected tab fades from the bright shade at 0%, through the light shade at 40%,
             ' to the dark shade at 100%.
@@ -358,12 +366,16 @@ Imports System.Drawing.Drawing2D
         e.Graphics.FillRectangle(b1, br1)
 
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            e.Graphics.DrawRectangle(New Pen(Me._SelectedTabColor), br1)
+            pn = New Pen(Me._SelectedTabColor)
+            e.Graphics.DrawRectangle(pn, br1)
+            pn.Dispose()
         Else
             If isline Then
                 ' Unselected tabs get only a top line, which is in the hover colour when the tab
                 ' is under the mouse.
-                e.Graphics.DrawLine(New Pen(cl), br1.X, br1.Y, br1.X + br1.Width - 1, br1.Y)
+                pn = New Pen(cl)
+                e.Graphics.DrawLine(pn, br1.X, br1.Y, br1.X + br1.Width - 1, br1.Y)
+                pn.Dispose()
             End If
         End If
 
