@@ -141,37 +141,43 @@ Partial Public Class Form_Main
                             Else
                                 extFormat = _FileExt1Format
                             End If
-                            ' attr belongs to the source, so the existence test matches the type
-                            ' being moved: Directory.Exists for folders and File.Exists for files.
-                            If (attr And FileAttributes.Directory) Then
+                            Try
+                                ' attr belongs to the source, so the existence test matches the type
+                                ' being moved: Directory.Exists for folders and File.Exists for files.
+                                If (attr And FileAttributes.Directory) Then
 
-                                For dc = 2 To 999
-                                    ' d2 is ByRef, so the caller receives the numbered name
-                                    ' actually used. extFormat builds the suffix between the base
-                                    ' name and the extension.
-                                    d2 = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
-                                    If Directory.Exists(d2) = False Then
-                                        Directory.Move(d1, d2)
-                                        Exit For
-                                    End If
-                                Next
+                                    For dc = 2 To 999
+                                        ' d2 is ByRef, so the caller receives the numbered name
+                                        ' actually used. extFormat builds the suffix between the base
+                                        ' name and the extension.
+                                        d2 = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
+                                        If Directory.Exists(d2) = False Then
+                                            Directory.Move(d1, d2)
+                                            Exit For
+                                        End If
+                                    Next
 
-                            Else
+                                Else
 
-                                For dc = 2 To 999
-                                    d2 = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
-                                    If File.Exists(d2) = False Then
-                                        File.Move(d1, d2)
-                                        Exit For
-                                    End If
-                                Next
+                                    For dc = 2 To 999
+                                        d2 = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
+                                        If File.Exists(d2) = False Then
+                                            File.Move(d1, d2)
+                                            Exit For
+                                        End If
+                                    Next
 
-                            End If
+                                End If
 
-                            ' The loop counter reaches 1000 only when every suffix from 2 to 999
-                            ' is taken, so this gives 0 after a numbered move and 5 when no free
-                            ' name was found.
-                            fnfResult = Convert.ToInt32(dc > 999) * 5   'boolを0 or 1に変換 (中止 or 失敗)
+                                ' The loop counter reaches 1000 only when every suffix from 2 to 999
+                                ' is taken, so this gives 0 after a numbered move and 5 when no free
+                                ' name was found.
+                                fnfResult = Convert.ToInt32(dc > 999) * 5   'boolを0 or 1に変換 (中止 or 失敗)
+                            Catch
+                                ' A failed numbered move (a lock, or a folder of that name for a file)
+                                ' counts as a failure, like no free name.
+                                fnfResult = 5
+                            End Try
 
                         End If
 

@@ -572,7 +572,7 @@ NX2:      If ChcKerr Then Exit For
       mf(10) = New Form_Main.MenuField(31, "指定文字(*)の削除")
       mf(11) = New Form_Main.MenuField(40, "先頭の指定文字数を残す")
       mf(12) = New Form_Main.MenuField(41, "先頭の指定文字数を削除")
-      mf(13) = New Form_Main.MenuField(_MaxNumberCount, "末尾の指定文字数を残す")
+      mf(13) = New Form_Main.MenuField(50, "末尾の指定文字数を残す")
       mf(14) = New Form_Main.MenuField(51, "末尾の指定文字数を削除")
       mf(15) = New Form_Main.MenuField(5, "作成日時に変更")
       mf(16) = New Form_Main.MenuField(6, "更新日時に変更")

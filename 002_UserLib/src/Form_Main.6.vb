@@ -36,7 +36,7 @@ Partial Public Class Form_Main
 				Case 10 : idx = 2
 				Case 11 :idx = 4
 				Case 20, 30 :idx = 0
-				Case 40, _MaxNumberCount: idx = 10
+				Case 40, 50: idx = 10
 				Case Else :idx = 8
 			End Select
 

@@ -39,14 +39,14 @@ Partial Public Class Form_Main
         ' Cancelled drags and drops inside the list need no cleanup here. Inner drops are
         ' reordered by ListView_DragDrop.
         If Not (_Lsv_DragCancel Or _Lsv_InnerDrop) Then
-            ' After a move, or when no effect is reported, items whose path no longer exists as a
-            ' file are dropped from the list. The pause lets the target finish first.
+            ' After a move, or when no effect is reported, items whose path no longer exists are
+            ' dropped from the list. The pause lets the target finish first.
             If effect = DragDropEffects.None OrElse (effect And DragDropEffects.Move) = DragDropEffects.Move Then
                 Threading.Thread.Sleep(_DropDelay)
                 With ListView
                     .BeginUpdate()
                     For Each sel As ListViewItem In .SelectedItems
-                        If Not File.Exists(sel.Text) Then sel.Remove()
+                        If Not PathExists(sel.Text) Then sel.Remove()
                     Next
                     ' With the list empty, the duplicate check is switched off.
                     If .Items.Count = 0 Then _Lsv_DupCheckFlg = False
@@ -348,7 +348,8 @@ Partial Public Class Form_Main
         Else
             Cmb_Text_1.Text = IO.Path.GetFileNameWithoutExtension(val)
         End If
-        Clipboard.SetText(Cmb_Text_1.Text)
+        ' Clipboard.SetText rejects an empty string, so an empty name is not copied.
+        If Cmb_Text_1.Text.Length <> 0 Then Clipboard.SetText(Cmb_Text_1.Text)
         _ChangeCancelFlag = False
     End Sub
 
@@ -358,9 +359,12 @@ Partial Public Class Form_Main
             ' message loop, and the Catch below shows that message.
             Dim prc As Process = Process.Start(ListView.SelectedItems(0).Text)
             If prc IsNot Nothing Then
-                prc.WaitForInputIdle()
-                prc.Close()
-                prc.Dispose()
+                Try
+                    prc.WaitForInputIdle()
+                Finally
+                    prc.Close()
+                    prc.Dispose()
+                End Try
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -540,7 +544,7 @@ Partial Public Class Form_Main
     Private Sub Lbl_Items_DoubleClick(sender As Object, e As EventArgs) Handles Lbl_Items.DoubleClick
         Dim key As String = CStr(Microsoft.Win32.Registry.GetValue( _
                 "HKEY_CURRENT_USER\AppEvents\Schemes\Apps\Explorer\EmptyRecycleBin\.Current", "", Nothing))
-        If key Is Nothing Then
+        If String.IsNullOrEmpty(key) Then
             Beep()
         Else
             Dim dir As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows)

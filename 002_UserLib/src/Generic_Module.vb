@@ -127,7 +127,7 @@ Friend Module Generic_Module
         ' Clamps the length to 6..16 characters.
         If length < 6 Then length = 6 Else If length > 16 Then length = 16
         Dim s As New System.Text.StringBuilder(length)
-        Dim rnd As New Random
+        Static rnd As New Random
         For i As Integer = 1 To length
             ' Every character in this set is legal in a Windows file name.
             Dim index As Integer = rnd.Next("0123456789+-=^[]_abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ".Length)

@@ -364,6 +364,70 @@ Public Class FormMainJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Rows dragged out onto a window that takes them as a move: the rows of the moved files leave
+    ''' the list, the folder left where it was keeps its row. A timer inside the drag's own loop
+    ''' puts the pointer on the target and lets the button go; Mono hands over the drop only after
+    ''' the drag has returned, so the files go as the target is entered.
+    ''' </summary>
+    <Fact>
+    Public Sub ManageList_DragOutKeepsTheRowsOfItemsStillThere()
+        Using m As New MainForm(Ini), target As New Form With {.AllowDrop = True, .StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(1100, 850, 150, 150)},
+              tm As New Timer With {.Interval = 50}
+            m.Frm.Location = Point.Empty
+            m.Drop("a.txt", "b.txt", "d/")
+            For Each i As ListViewItem In m.Frm.ListView.Items : i.Selected = True : Next
+            Dim ticks As Integer, entered As Integer = 97   ' the button goes 3 ticks after the target is entered, or at tick 100
+            AddHandler target.DragEnter, Sub(s, e)
+                                             e.Effect = DragDropEffects.Move
+                                             File.Delete(m.Item("a.txt")) : File.Delete(m.Item("b.txt"))
+                                             entered = ticks
+                                         End Sub
+            Dim post As MethodInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethods(BindingFlags.Static Or BindingFlags.NonPublic).First(Function(x) x.Name = "PostMessage" AndAlso x.GetParameters().Length = 4)
+            AddHandler tm.Tick, Sub()
+                                    ticks += 1
+                                    If ticks = 1 Then Cursor.Position = New Point(1175, 925)
+                                    If ticks = entered + 3 Then post.Invoke(Nothing, {m.Frm.ListView.Handle, [Enum].ToObject(post.GetParameters()(1).ParameterType, &H202), IntPtr.Zero, IntPtr.Zero})
+                                End Sub
+            AddHandler target.Shown, Sub()
+                                         tm.Start()
+                                         Invoke(m.Frm, "ListView_ItemDrag", m.Frm.ListView, New ItemDragEventArgs(MouseButtons.Left, m.Frm.ListView.Items(0)))
+                                         tm.Stop()
+                                         target.Close()
+                                     End Sub
+            target.ShowDialog()
+            Assert.Equal({"d"}, m.Names())
+        End Using
+    End Sub
+
+    ''' <summary>名前取得 of the extension (rule 3) on a name without one: nothing to copy, and no error.</summary>
+    <Fact>
+    Public Sub NameAcquisition_OfAMissingExtension()
+        Using m As New MainForm(Ini)
+            m.Drop("noext")
+            m.Frm.Cmb_Ext.SelectedIndex = 3
+            m.Frm.ListView.Items(0).Selected = True
+            Invoke(m.Frm, "StripMenu_NameAcquisition_Click", m.Frm.StripMenu_NameAcquisition, EventArgs.Empty)
+            Assert.Equal("", m.Frm.Cmb_Text_1.Text)
+            Assert.False(CBool(GetField(m.Frm, "_ChangeCancelFlag")))
+        End Using
+    End Sub
+
+    ''' <summary>A double-click on the item count with the recycle-bin sound set to none only beeps.</summary>
+    <Fact>
+    Public Sub ItemCount_DoubleClickWithNoRecycleBinSound()
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("AppEvents\Schemes\Apps\Explorer\EmptyRecycleBin\.Current"),
+              m As New MainForm(Ini)
+            Dim old As Object = key.GetValue("")
+            key.SetValue("", "")
+            Try
+                Invoke(m.Frm, "Lbl_Items_DoubleClick", m.Frm.Lbl_Items, EventArgs.Empty)
+            Finally
+                If old Is Nothing Then key.DeleteValue("") Else key.SetValue("", old)
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Modes_ButtonsLampsAndColumnResize()
         Using m As New MainForm(Ini)

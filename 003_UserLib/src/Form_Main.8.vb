@@ -554,8 +554,11 @@ Partial Public Class Form_Main
         Try
             Dim prc As Process = Process.Start(ListView.SelectedItems(0).Text)
             If prc IsNot Nothing Then
-                prc.WaitForInputIdle()
-                prc.Dispose()
+                Try
+                    prc.WaitForInputIdle()
+                Finally
+                    prc.Dispose()
+                End Try
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
