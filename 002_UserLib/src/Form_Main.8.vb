@@ -368,10 +368,10 @@ Partial Public Class Form_Main
             Case 31       ' 文字削除（複数）
               tFileName = Replace(tFileName, Cmb_Text_1.Text, "", 1, -1)
             ' Mode 40 keeps the first N characters and 50 the last N. With "abcdef" and N 2 they
-            ' give "ab" and "ef". N at or above the length empties the name.
+            ' give "ab" and "ef". N at or above the length keeps the whole name.
             Case 40, 50   ' 文字列トリミング指定数
-              tTrimStart = Convert.ToInt32(Cmb_Num.Text)
-              If tTrimStart >= tFileName.Length Then
+              tTrimStart = Math.Min(Convert.ToInt32(Cmb_Num.Text), tFileName.Length)
+              If tTrimStart = 0 Then
                 tFileName = ""
               Else
                 If tModeNo = 40 Then

@@ -41,6 +41,22 @@ Public Class FormMainRulesTests
         End Using
     End Sub
 
+    ''' <summary>A keep rule with a count as large as the name keeps the whole name.</summary>
+    <Theory>
+    <InlineData(40)>
+    <InlineData(50)>
+    Public Sub Rule_KeepingAsManyAsTheNameHasKeepsIt(ByVal rule As Integer)
+        Using m As New MainForm(Ini)
+            m.Drop("ab.txt")
+            m.Frm.Cmb_File.SelectedValue = rule
+            m.Frm.Cmb_Num.SelectedIndex = 1
+            Using MainForm.Answer(Of MessageBoxEx)(Sub(b) b.DialogResult = DialogResult.OK)
+                Invoke(m.Frm, "Btn_Exec_Click", m.Frm.Btn_Exec, EventArgs.Empty)
+            End Using
+            Assert.Equal({"ab.txt"}, Directory.GetFiles(m.Work).Select(Function(f) Path.GetFileName(f)).ToArray())
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A taken name: Mono reports it with HRESULT 0x11, not ERROR_ALREADY_EXISTS (0x800700B7), so the
     ''' 名前修正 question is not reached; the error is shown and logged and the run stops (2).
