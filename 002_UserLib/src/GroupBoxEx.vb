@@ -357,6 +357,7 @@ Imports System.Windows.Forms
 
     Private Overloads Sub Me_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
         SetTrimText()
+        SetRegion()
         SetDrawPoint()
     End Sub
 

@@ -7,6 +7,14 @@ Public Class GroupBoxExTests
         Return frm
     End Function
 
+    ''' <summary>Whether the region, as it is drawn, covers the middle of the box.</summary>
+    Private Shared Function CoversMiddle(ByVal box As GroupBoxEx) As Boolean
+        Using bmp As New Bitmap(box.Width, box.Height), g As Graphics = Graphics.FromImage(bmp)
+            g.FillRegion(Brushes.Black, box.Region)
+            Return bmp.GetPixel(box.Width \ 2, box.Height \ 2).A <> 0
+        End Using
+    End Function
+
     ''' <summary>The caption's rectangle lies over the caption label, and a right click on the caption
     ''' reaches the group box's MouseDown at a point inside it, as the settings quick menu needs.</summary>
     <Fact>
@@ -24,7 +32,8 @@ Public Class GroupBoxExTests
     End Sub
 
     ''' <summary>Right to left puts the caption at the right end; the top line runs through the
-    ''' caption, or along the edge when there is none.</summary>
+    ''' caption, or along the edge when there is none, and the region then keeps only the frame.
+    ''' Both follow a text change.</summary>
     <Fact>
     Public Sub Caption_PlacedByRightToLeftAndText()
         Dim box As New GroupBoxEx With {.Text = "対 象", .RightToLeft = RightToLeft.Yes}
@@ -33,6 +42,9 @@ Public Class GroupBoxExTests
             Assert.Equal(box.LabelRectangle.Height \ 2, CType(GetField(box, "_pt_DarkLine"), Point())(0).Y)
             box.Text = ""
             Assert.Equal(0, CType(GetField(box, "_pt_DarkLine"), Point())(0).Y)
+            Assert.False(CoversMiddle(box))
+            box.Text = "対 象"
+            Assert.True(CoversMiddle(box))
         End Using
     End Sub
 End Class
