@@ -825,7 +825,9 @@ Public Class LabelSL
         End If
         ' Scale against 96 DPI, e.g. 1.25 at 120 DPI. 1.333334 is about 96 / 72, the pixels per
         ' point at 96 DPI, so a 9 pt font gives 12 pixels at 96 DPI.
-        Me._FontSizeMpf = Me.CreateGraphics().DpiX / 96 '（小数表示対応用）
+        Dim g As Graphics = Me.CreateGraphics()
+        Me._FontSizeMpf = g.DpiX / 96 '（小数表示対応用）
+        g.Dispose()
         Me._FontSizeInPointsMpf = Me._FontSizeMpf * 1.333334F
         Me._FontPixelSize = Me.Font.SizeInPoints * Me._FontSizeInPointsMpf
         Me._PushSize = Me.Size
@@ -957,9 +959,9 @@ Public Class LabelSL
     End Sub
 
     Private Sub Me_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDoubleClick
-        If Me._AllowClipboard Then
+        If Me._AllowClipboard AndAlso Me._DrawText.Length > 0 Then
             ' Copies the drawn text, which is trimmed, has no line breaks and is at most 128
-            ' characters, rather than the raw Text.
+            ' characters, rather than the raw Text. A blank text copies nothing.
             System.Windows.Forms.Clipboard.SetText(Me._DrawText)
         End If
     End Sub

@@ -68,4 +68,16 @@ Public Class LabelSLTests
             Assert.True(InkColumns(lbl)(1) > plain)
         End Using
     End Sub
+
+    ''' <summary>A double click on a blank label with AllowClipboard copies nothing and leaves the
+    ''' clipboard as it was.</summary>
+    <Fact>
+    Public Sub DoubleClick_OnBlankTextLeavesClipboard()
+        Dim lbl As New LabelSL With {.AllowClipboard = True, .Text = "  "}
+        Using frm As Form = Shown(lbl)
+            Clipboard.SetText("前の内容")
+            Invoke(lbl, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))
+            Assert.Equal("前の内容", Clipboard.GetText())
+        End Using
+    End Sub
 End Class
