@@ -623,7 +623,9 @@ Public Class MessageBoxEx
             Const DefaultHoriMargin As Integer = _ControlMargin
             ' The fixed width is eight times the font size in points, scaled by DPI. For a 9 pt
             ' font at 96 DPI this is 72, so every button is at least 72 wide.
-            Dim ZoomRatio As Single = DefaultHoriMargin * (CreateGraphics.DpiX / 96)
+            Dim cg As Graphics = CreateGraphics()
+            Dim ZoomRatio As Single = DefaultHoriMargin * (cg.DpiX / 96)
+            cg.Dispose()
             ButtonFixWidth = Convert.ToInt32(Font.SizeInPoints * ZoomRatio)
         Else
             ButtonFixWidth = _MinButton_Width
@@ -807,7 +809,7 @@ Public Class MessageBoxEx
         CType(Me.Controls("Button_" & DefaultIndex), ButtonEx).Select()
 
         '親フォームのHoverColorプロパティを取得
-        Dim TargetProp As PropertyInfo = Owner.GetType.GetProperty("HoverColor")
+        Dim TargetProp As PropertyInfo = If(Owner Is Nothing, Nothing, Owner.GetType.GetProperty("HoverColor"))
         ' Color.Empty counts as Nothing here. Once a colour is found, from the owner's HoverColor
         ' property or from SystemColors.Highlight, it is kept for every later call on this
         ' instance.
@@ -850,6 +852,8 @@ Public Class MessageBoxEx
         Handles Me.Load
 
         '一つ前のフォーム更新（一瞬チカッとさせる）
+        ' Owner stays Nothing when the owner given is Nothing or not a Form; nothing to update then.
+        If Owner Is Nothing Then Exit Sub
         If Owner.OwnedForms.Length < 2 Then
             ' OwnedForms includes this dialog (on Mono it may not, and is then empty). A length of
             ' 1 or 0 means the owner lies directly beneath; otherwise index Length - 2 is the form

@@ -12,6 +12,15 @@ Public Class MessageBoxExTests
         End Using
     End Sub
 
+    ''' <summary>The owner is optional: Dialog opens without one and returns the button pressed.</summary>
+    <Fact>
+    Public Sub Dialog_OpensWithoutOwner()
+        Using box As New MessageBoxEx
+            AddHandler box.Shown, Sub() CType(box.Controls("Button_1"), ButtonEx).PerformClick()
+            Assert.Equal(DialogResult.OK, CType(box.Dialog(Nothing, "完了しました。"), DialogResult))
+        End Using
+    End Sub
+
     ''' <summary>Escape is refused while the box has no Cancel button (YesNo); the same box used
     ''' again with a Cancel button closes on Escape, answering Cancel.</summary>
     <Fact>
