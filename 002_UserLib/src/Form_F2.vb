@@ -354,8 +354,8 @@ Partial Public Class Form_F2
         Me.Width += (_TextWidth - Txt_AfterName.Width) 'Me.Widthで走らせる必要あり
         AddHandler Me.Resize, AddressOf Me_Resize 'ボタン処理動作中は幅を変化させない
 
-        ' Local that hides the field: the width of the screen holding the form.
-        Dim _MaxClientWidth As Integer = Screen.GetBounds(Me).Width
+        ' Local that hides the field: the right edge of the screen holding the form.
+        Dim _MaxClientWidth As Integer = Screen.GetBounds(Me).Right
         Dim ClientLeft As Integer = Me.Location.X
         Dim ClientWidth As Integer = Me.Width + ClientLeft
 

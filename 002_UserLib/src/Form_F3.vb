@@ -70,7 +70,7 @@ Partial Public Class Form_F3
     MinH = _MinClientSize.Height + ToCaption
     ' A window sitting at its old limit is moved to the new limit.
     If Me.Size = Me.MinimumSize Then
-      If MinW >= Me.MinimumSize.Width AndAlso MinH >= Me.MinimumSize.Height Then
+      If MinW = Me.MinimumSize.Width AndAlso MinH = Me.MinimumSize.Height Then
       Else
         _FormResizeFlag = True
         Me.MinimumSize = New Size(MinW, MinH)
@@ -87,7 +87,7 @@ Partial Public Class Form_F3
     MaxW = _MaxClientSize.Width + ToFrame
     MaxH = _MaxClientSize.Height + ToCaption
     If Me.Size = Me.MaximumSize Then
-      If MaxW <= Me.MaximumSize.Width AndAlso MaxH <= Me.MaximumSize.Height Then
+      If MaxW = Me.MaximumSize.Width AndAlso MaxH = Me.MaximumSize.Height Then
       Else
         _FormResizeFlag = True
         Me.MaximumSize = New Size(MaxW, MaxH)

@@ -72,10 +72,10 @@ Partial Public Class Form_F3
 
         clientw = _MinClientSize.Width + borderspace
         clienth = _MinClientSize.Height + currentspace
-        ' A window sitting at its minimum follows a smaller new minimum. Otherwise only the limit
+        ' A window sitting at its minimum follows a new minimum. Otherwise only the limit
         ' changes.
         If Me.Size = Me.MinimumSize Then
-            If clientw < Me.MinimumSize.Width Or clienth < Me.MinimumSize.Height Then
+            If clientw <> Me.MinimumSize.Width Or clienth <> Me.MinimumSize.Height Then
                 _FormResizeFlag = True
                 Me.MinimumSize = New Size(clientw, clienth)
                 Me.Size = Me.MinimumSize
@@ -90,7 +90,7 @@ Partial Public Class Form_F3
         clientw = _MaxClientSize.Width + borderspace
         clienth = _MaxClientSize.Height + currentspace
         If Me.Size = Me.MaximumSize Then
-            If clientw > Me.MaximumSize.Width Or clienth > Me.MaximumSize.Height Then
+            If clientw <> Me.MaximumSize.Width Or clienth <> Me.MaximumSize.Height Then
                 _FormResizeFlag = True
                 Me.MaximumSize = New Size(clientw, clienth)
                 Me.Size = Me.MaximumSize
