@@ -30,9 +30,9 @@ Partial Public Class Form_F3
         Lbl_FileName.Text = _Fname
 
         _BeforeAttributes = _Fattr
-        Chk_R.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_READONLY) > 0
-        Chk_H.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_HIDDEN) > 0
-        Chk_S.Checked = (_Fattr And Cw32.System.iobject.FileAttributes.FILE_ATTRIBUTE_SYSTEM) > 0
+        Chk_R.Checked = (_Fattr And IO.FileAttributes.ReadOnly) > 0
+        Chk_H.Checked = (_Fattr And IO.FileAttributes.Hidden) > 0
+        Chk_S.Checked = (_Fattr And IO.FileAttributes.System) > 0
         ' -1 (several items, all three boxes ticked) makes the next tick change take the clearing
         ' path in Chk_RHS_CheckedChanged. A single item keeps its own bits, so Ok shows only on a
         ' change.

@@ -6,12 +6,3 @@ Namespace Global.AltTm
         End Sub
     End Module
 End Namespace
-
-Namespace Cw32.System.iobject
-    ' ファイル属性 (読み取り専用、隠しファイル、システムファイル)
-    Public Enum FileAttributes As Integer
-        FILE_ATTRIBUTE_READONLY = 1
-        FILE_ATTRIBUTE_HIDDEN = 2
-        FILE_ATTRIBUTE_SYSTEM = 4
-    End Enum
-End Namespace
