@@ -9,7 +9,7 @@ Public Class ButtonEx
     ''' <summary>
     ''' The 2-pixel edge is counted once on each side, which makes 4 pixels in total.
     ''' </summary>
-    Private Const _InternaldPadding As Integer = 4
+    Private Const _InternalPadding As Integer = 4
     Private Const _InternalOffset As Integer = 2
     Private _TextHeight As Integer
     Private _AutoTextAdjust As Integer
@@ -145,8 +145,8 @@ Public Class ButtonEx
             ' ring for the edge lines.
             If Not _BackImage(bg_layer) Is Nothing Then e.Graphics.DrawImage(_BackImage(bg_layer), New Point(2, 2))
         Else
-            w = Me.Width - _InternaldPadding
-            h = Me.Height - _InternaldPadding
+            w = Me.Width - _InternalPadding
+            h = Me.Height - _InternalPadding
             Dim brush_Back As New SolidBrush(_cl_Highlight0)
             e.Graphics.FillRectangle(brush_Back, New Rectangle(2, 2, w, h))
             brush_Back.Dispose()
@@ -211,11 +211,11 @@ Public Class ButtonEx
             End If
 
             ' The text rectangle is inset by 2 pixels on each side: _InternalOffset on the left
-            ' and top, and the rest of _InternaldPadding on the right and bottom.
+            ' and top, and the rest of _InternalPadding on the right and bottom.
             pt_x = _TextPadding.Left + pt_ofs + _InternalOffset
             pt_y = _TextPadding.Top + pt_ofs + _InternalOffset
-            w = Me.Width - _TextPadding.Horizontal - _InternaldPadding
-            h = Me.Height - _TextPadding.Vertical - _InternaldPadding
+            w = Me.Width - _TextPadding.Horizontal - _InternalPadding
+            h = Me.Height - _TextPadding.Vertical - _InternalPadding
 
             sf.FormatFlags = StringFormatFlags.LineLimit
             sf.HotkeyPrefix = Me.HotkeyPrefix
@@ -429,8 +429,8 @@ Public Class ButtonEx
     <DebuggerStepThrough()> _
     Private Sub SetAutoTextAdjust()
         '高さを考慮し、且つTextAlignプロパティを利用して太字約物画素記録で上下移動幅を決定
-        Dim w As Integer = Me.Width - _TextPadding.Horizontal - _InternaldPadding
-        Dim h As Integer = Me.Height - _TextPadding.Vertical - _InternaldPadding
+        Dim w As Integer = Me.Width - _TextPadding.Horizontal - _InternalPadding
+        Dim h As Integer = Me.Height - _TextPadding.Vertical - _InternalPadding
         ' Only middle alignments are measured, and only when at least one font line fits and the
         ' width is more than 1. In every other case, the shift is 0.
         If ((Me.TextAlign And (ContentAlignment.MiddleCenter Or ContentAlignment.MiddleLeft _

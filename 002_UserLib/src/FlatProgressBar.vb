@@ -391,7 +391,7 @@ Partial Class FlatProgressBar
     ''' <summary>
     ''' Derives the shades of ForeColor used for gradients. Lighter shades add a fraction of al
     ''' (1-v, capped at 0.4). Darker shades lie between vd (66.5% of v) and v. Example: v=0.5 gives
-    ''' al=0.4, Light1..Loght4 at 0.56/0.62/0.68/0.80, and Dark1..Dark3 at 0.4665/0.3995/0.3325.
+    ''' al=0.4, Light1..Light4 at 0.56/0.62/0.68/0.80, and Dark1..Dark3 at 0.4665/0.3995/0.3325.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub SetBarColor()
@@ -407,7 +407,7 @@ Partial Class FlatProgressBar
         Me._cl_Light1 = Me.ColorHSVtoRGB(H, s, v + (al * 0.15!))
         Me._cl_Light2 = Me.ColorHSVtoRGB(H, s, v + (al * 0.3!))
         Me._cl_Light3 = Me.ColorHSVtoRGB(H, s, v + (al * 0.45!))
-        Me._cl_Loght4 = Me.ColorHSVtoRGB(H, s, v + (al * 0.75!))
+        Me._cl_Light4 = Me.ColorHSVtoRGB(H, s, v + (al * 0.75!))
         Me._cl_Dark1 = Me.ColorHSVtoRGB(H, s, vd + (vl * 0.8!))
         Me._cl_Dark2 = Me.ColorHSVtoRGB(H, s, vd + (vl * 0.4!))
         Me._cl_Dark3 = Me.ColorHSVtoRGB(H, s, vd)
@@ -556,7 +556,7 @@ Partial Class FlatProgressBar
                 cb_Value.Colors = {Me._cl_Light3, Me.ForeColor, Me._cl_Dark1, Me._cl_Dark2}
             Case Gradation.Strength
                 cb_Value.Positions = {0.0F, 0.35F, 0.65F, 0.85F, 1.0F}
-                cb_Value.Colors = {Me._cl_Light3, Me._cl_Loght4, Me._cl_Light1, Me.ForeColor, Me._cl_Dark2}
+                cb_Value.Colors = {Me._cl_Light3, Me._cl_Light4, Me._cl_Light1, Me.ForeColor, Me._cl_Dark2}
         End Select
 
         ' An empty bar (Value at Minimum) draws no fill. A zero-width range (Minimum = Maximum)
@@ -596,7 +596,7 @@ Partial Class FlatProgressBar
     Private _cl_Light1 As Color '最明色
     Private _cl_Light2 As Color '明色
     Private _cl_Light3 As Color '暗明色
-    Private _cl_Loght4 As Color '超暗明色
+    Private _cl_Light4 As Color '超暗明色
     Private _cl_Dark1 As Color  '暗色
     Private _cl_Dark2 As Color  '超暗色
     Private _cl_Dark3 As Color  '黒色

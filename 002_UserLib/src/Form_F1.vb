@@ -70,12 +70,12 @@ Public Class Form_F1
         ' Me_SystemColorsChanged, the dialog is left on Tab_Font.
         Me.TabControl.SelectTab(Me.Tab_Font)
         '
-        Me.AdjustScrolBarWidth()
+        Me.AdjustScrollBarWidth()
         '
     End Sub
 
     '>>> Subroutine Internal (環境に合わせてスクロールバーの幅を調整する)
-    Private Sub AdjustScrolBarWidth()
+    Private Sub AdjustScrollBarWidth()
         Dim AdjustValue As Integer
         '
         AdjustValue = Windows.Forms.SystemInformation.VerticalScrollBarWidth - Me._BaseScrollBarWidth

@@ -80,14 +80,14 @@ Partial Public Class Form_F2
                                   False _
                                  )
 
-        Dim CaliculationWidthAfterName As Integer = GetTextWidth( _
+        Dim CalculationWidthAfterName As Integer = GetTextWidth( _
                                                                  Txt_AfterName.Text, _
                                                                  _MaxWidth, _
                                                                  Chk_Ext.Checked _
                                                                 )
 
-        If CaliculationWidthAfterName > _TextWidth Then
-            _TextWidth = CaliculationWidthAfterName
+        If CalculationWidthAfterName > _TextWidth Then
+            _TextWidth = CalculationWidthAfterName
         End If
 
     End Sub

@@ -241,7 +241,7 @@ Partial Public Class Form_Main
     Dim tPathName As String
     Dim tDirectoryName As String
     Dim tFileName As String
-    Dim tExtoName As String
+    Dim tExtName As String
     Dim tModeNo As Integer
     Dim tTrimStart As Integer
     Dim tNameLength As Integer
@@ -320,7 +320,7 @@ Partial Public Class Form_Main
         tPathName = tList.Item(tIndex)
         tDirectoryName = System.IO.Path.GetDirectoryName(tPathName)
         tFileName = System.IO.Path.GetFileNameWithoutExtension(tPathName)
-        tExtoName = System.IO.Path.GetExtension(tPathName)
+        tExtName = System.IO.Path.GetExtension(tPathName)
         '
         If IsNothing(tDirectoryName) Then
           tFileName = ""
@@ -403,21 +403,21 @@ Partial Public Class Form_Main
           Case 1, 2       ' Case change
             ' Indexes 1 and 2 map to VbStrConv.Uppercase and Lowercase. The extension includes its
             ' dot.
-            tExtoName = StrConv(tExtoName, CType(Cmb_Ext.SelectedIndex, VbStrConv))
+            tExtName = StrConv(tExtName, CType(Cmb_Ext.SelectedIndex, VbStrConv))
           Case 3
             ' "\0" in the first box gives an extension only to names without one. "\0" in the
             ' second box removes the first box's text, and a lone "." left over is dropped, e.g.
             ' ".bak" with "bak" becomes "". Otherwise the first match is replaced.
             If (Cmb_Text_1.Text = "\0") Then
-              If tExtoName.Length = 0 Then tExtoName = "." & Cmb_Text_2.Text.TrimEnd()
+              If tExtName.Length = 0 Then tExtName = "." & Cmb_Text_2.Text.TrimEnd()
             ElseIf (Cmb_Text_2.Text = "\0") Then        ' set:\0 を削除
-              If tExtoName.Length <> 0 Then
-                tExtoName = Replace(tExtoName, Cmb_Text_1.Text, "", 1, 1)
-                If tExtoName.Length = 1 Then tExtoName = ""
+              If tExtName.Length <> 0 Then
+                tExtName = Replace(tExtName, Cmb_Text_1.Text, "", 1, 1)
+                If tExtName.Length = 1 Then tExtName = ""
               End If
             Else
-              If tExtoName.Length <> 0 Then
-                tExtoName = Replace(tExtoName, Cmb_Text_1.Text, Cmb_Text_2.Text, 1, 1)
+              If tExtName.Length <> 0 Then
+                tExtName = Replace(tExtName, Cmb_Text_1.Text, Cmb_Text_2.Text, 1, 1)
               End If
             End If
         End Select
@@ -427,8 +427,8 @@ Partial Public Class Form_Main
         If IsNothing(tFileName) Then tFileName = ""
         tFileName = tFileName.TrimStart()
         ' An empty name with an empty extension after trimming leaves the item untouched.
-        If (tFileName.Length <> 0) OrElse (tExtoName.Length <> 0) Then
-          tPathName = IO.Path.Combine(tDirectoryName, tFileName & tExtoName)
+        If (tFileName.Length <> 0) OrElse (tExtName.Length <> 0) Then
+          tPathName = IO.Path.Combine(tDirectoryName, tFileName & tExtName)
           '
           If (tPathName = tList.Item(tIndex)) Then                ' 変化なし
             If (tPathName <> tItem.Text) Then                        ' 変化あり

@@ -64,7 +64,7 @@ Partial Public Class Form_F1
         TabControl.SelectTab(Tab_Log)
         TabControl.SelectTab(Tab_Color)
         TabControl.SelectTab(Tab_Font)
-        AdjustScrolBarWidth()
+        AdjustScrollBarWidth()
     End Sub
     '************************************************************************************************
     '機能      : スクロールバー幅に関するフォームコントロールの幅ズレを調整する
@@ -73,7 +73,7 @@ Partial Public Class Form_F1
     '
     '備考      : スクロールバー幅が変わるようなデバイスコンテキストのサイズ変更時のみ・・・
     '************************************************************************************************
-    Private Sub AdjustScrolBarWidth()
+    Private Sub AdjustScrollBarWidth()
         ' Widens the log combo boxes by any growth of the system scroll bar width over
         ' _BaseScrollBarWidth. The base is then moved up, so a repeated call adds nothing. A width
         ' of 20 against 16 widens each box by 4.
@@ -282,7 +282,7 @@ Partial Public Class Form_F1
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Needs Owner set, which ShowDialog(Owner) in Show provides.
         Font = Owner.Font
-        ' Must be set before ComboBoxFontSetting, which calls AdjustScrolBarWidth.
+        ' Must be set before ComboBoxFontSetting, which calls AdjustScrollBarWidth.
         _BaseScrollBarWidth = 16
         ' At 120 DPI this gives 1.25.
         Using g As Graphics = CreateGraphics()

@@ -26,7 +26,7 @@ Partial Public Class Form_F3
     Private Sub Me_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Call PreSetForm(Me)
 
-        My.Application.ReadWirteModeSetting(Application.CompanyName, Application.ProductName, sender.Name)
+        My.Application.ReadWriteModeSetting(Application.CompanyName, Application.ProductName, sender.Name)
         Lbl_FileName.Text = _Fname
 
         _BeforeAttributes = _Fattr

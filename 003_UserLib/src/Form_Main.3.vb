@@ -273,10 +273,10 @@ Partial Public Class Form_Main
   ''' text. "-5:30" gives -330 and "-5:30"; "+09:05" gives 545 and "+9:05".
   ''' </summary>
   Private Function TimeConvert(ByVal value As String, ByRef hhmm As String) As Integer
-    Dim TimeSingValue As Integer
+    Dim TimeSignValue As Integer
     Dim ScLength As Integer
     Dim HourValue As Integer
-    Dim MinuValue As Integer
+    Dim MinuteValue As Integer
 
     value = value.Trim
     'デフォルト、前回と同じ値等を適用する処理
@@ -285,26 +285,26 @@ Partial Public Class Form_Main
     End If
     ScLength = value.IndexOf(":")
     'TIME符号
-    TimeSingValue = Convert.ToInt32(value.Substring(0, 1) = "-")
+    TimeSignValue = Convert.ToInt32(value.Substring(0, 1) = "-")
     '時間部分(時間 : 分[0～23])
     HourValue = Math.Abs(StringToInteger(value.Substring(0, ScLength), False))
     '分部分(0～59)
-    MinuValue = Convert.ToInt32(value.Substring(ScLength + 1, value.Length - (ScLength + 1)))
+    MinuteValue = Convert.ToInt32(value.Substring(ScLength + 1, value.Length - (ScLength + 1)))
 
     '時間部分データ矯正
     If HourValue > 23 Then
       HourValue = 23
     End If
     '分部分データ矯正
-    If MinuValue > 59 Then
-      MinuValue = 59
+    If MinuteValue > 59 Then
+      MinuteValue = 59
     End If
 
-    ' TimeSingValue is 1 only for a leading minus. It picks the sign character here and the factor
+    ' TimeSignValue is 1 only for a leading minus. It picks the sign character here and the factor
     ' of +1 or -1 below. Hours above 23 and minutes above 59 were clamped, so "25:70" yields
     ' "+23:59" and 1439.
-    hhmm = "+-".Substring(TimeSingValue, 1) + String.Format("{0:0}:{1:00}", HourValue, MinuValue)
-    Return (1 - 2 * TimeSingValue) * ((HourValue * 60) + MinuValue)
+    hhmm = "+-".Substring(TimeSignValue, 1) + String.Format("{0:0}:{1:00}", HourValue, MinuteValue)
+    Return (1 - 2 * TimeSignValue) * ((HourValue * 60) + MinuteValue)
   End Function
 
 #End Region

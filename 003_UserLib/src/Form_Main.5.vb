@@ -584,7 +584,7 @@ Partial Public Class Form_Main
     '結果抽出
     Private Sub ShowOnlyResults()
         Dim itm As ListViewItem
-        Dim erace_cnt As Integer
+        Dim erase_cnt As Integer
         Dim flg As Boolean
 
         ListView.BeginUpdate()
@@ -596,11 +596,11 @@ Partial Public Class Form_Main
             ' and those items are kept.
             If itm.SubItems(1).BackColor = SystemColors.Window Then
                 itm.Remove()
-                erace_cnt += 1
+                erase_cnt += 1
             End If
         Next
 
-        If erace_cnt = 0 Then
+        If erase_cnt = 0 Then
             Beep()
         Else
             '表示をリセット

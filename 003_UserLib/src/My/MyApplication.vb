@@ -9,7 +9,7 @@ Namespace My
         End Sub
 
         ' 設定の保存先を 会社名\製品名 にする
-        Public Sub ReadWirteModeSetting(ByVal CompanyName As String, ByVal ProductName As String, ByVal Section As String)
+        Public Sub ReadWriteModeSetting(ByVal CompanyName As String, ByVal ProductName As String, ByVal Section As String)
             _SettingAppName = CompanyName & "\" & ProductName
         End Sub
 
