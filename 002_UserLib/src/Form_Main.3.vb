@@ -22,32 +22,32 @@ Partial Public Class Form_Main
 #Region "Private Procedure"
 
     '名前の変更
-    Private Function NameUpdate(ByVal d1 As String, ByRef d2 As String, _
+    Private Function NameUpdate(ByVal sourcePath As String, ByRef destPath As String, _
                                 ByVal state As Boolean) As Integer
 
         Dim attr As FileAttributes
         Dim tempPath As String
-        Dim fnfResult As Integer
+        Dim Result As Integer
         Dim ioMsg As String
 
         Try
 
-            attr = File.GetAttributes(d1)
+            attr = File.GetAttributes(sourcePath)
 
             If (attr And FileAttributes.Directory) Then
                 ' Only a case-only folder rename takes the two-step route. The first move fails
                 ' into the handlers below if _TempFolderName already exists in that folder.
-                If d1.ToLower = d2.ToLower Then
+                If sourcePath.ToLower = destPath.ToLower Then
                     'フォルダの大文字、小文字変更の場合は
                     '若干不安があるので一旦他の名前に変更してから.
-                    tempPath = Path.Combine(Path.GetDirectoryName(d2), _TempFolderName)
-                    Directory.Move(d1, tempPath)
-                    Directory.Move(tempPath, d2)
+                    tempPath = Path.Combine(Path.GetDirectoryName(destPath), _TempFolderName)
+                    Directory.Move(sourcePath, tempPath)
+                    Directory.Move(tempPath, destPath)
                 Else
-                    Directory.Move(d1, d2)
+                    Directory.Move(sourcePath, destPath)
                 End If
             Else
-                File.Move(d1, d2)
+                File.Move(sourcePath, destPath)
             End If
 
         Catch fnfEx As FileNotFoundException  'ファイル無し
@@ -58,12 +58,12 @@ Partial Public Class Form_Main
                 ' repaint while the dialog is open, then resumed so the caller's EndUpdate stays
                 ' balanced.
                 ListView.EndUpdate()
-                fnfResult = ShowFnfMessage(d1, state)
+                Result = ShowFnfMessage(sourcePath, state)
                 ListView.BeginUpdate()
                 ' ShowFnfMessage returns DialogResult numbering (Yes 6, No 7), so subtracting 5
                 ' maps continue to 1 (skip) and stop to 2. The OK-only notice returns 7 and so
                 ' always gives 2.
-                Return fnfResult - 5
+                Return Result - 5
             End If
             Return 1  'スキップ
 
@@ -79,16 +79,16 @@ Partial Public Class Form_Main
                         ' Shift-JIS (code page 932) counts a full-width character as 2 bytes. For
                         ' example, a path of 20 full-width characters counts 40 and still gets the
                         ' two-line message.
-                        fnfResult = System.Text.Encoding.GetEncoding(932).GetByteCount(d1)
-                        If fnfResult <= 40 Then 'しきい値は適当(半角で80文字超えで改行)
-                            ioMsg = "別のプロセスで使用されているため、" & vbCr & _
-                                    "プロセスはファイルにアクセスできません。" & vbCr & vbCr & d1
+                        Result = System.Text.Encoding.GetEncoding(932).GetByteCount(sourcePath)
+                        If Result <= 40 Then 'しきい値は適当(半角で80文字超えで改行)
+                            ioMsg = _Msg_Io1 & vbCr & _
+                                    _Msg_Io2 & sourcePath
                         Else
-                            ioMsg = "別のプロセスで使用されているため、プロセスはファイルにアクセスできません。" & vbCr & vbCr & d1
+                            ioMsg = _Msg_Io1 & _Msg_Io2 & sourcePath
                         End If
                         svMsgBox.SetButtonText(2, "スキップ")    'No.2 : No → Ignore
                         svMsgBox.SetButtonText(3, "中止")
-                        fnfResult = svMsgBox.Dialog(
+                        Result = svMsgBox.Dialog(
                             Me,
                             ioMsg,
                             _Msg_Cap,
@@ -99,9 +99,9 @@ Partial Public Class Form_Main
                             _MessageBoxSound)
 
                     Case &H80070003           'ディレクトリが見つからない
-                        fnfResult = svMsgBox.Dialog(
+                        Result = svMsgBox.Dialog(
                             Me,
-                            _Msg_Pnf & d1 & vbCr & d2 & _Msg_Nxt,
+                            _Msg_Pnf & sourcePath & vbCr & destPath & _Msg_Nxt,
                             _Msg_Cap,
                             MessageBoxEx.Buttons.CenterYesNo,
                             MessageBoxIcon.Exclamation,
@@ -113,9 +113,9 @@ Partial Public Class Form_Main
                         svMsgBox.SetButtonText(1, "名前修正")
                         svMsgBox.SetButtonText(2, "スキップ")
                         svMsgBox.SetButtonText(3, "中止")
-                        fnfResult = svMsgBox.Dialog(
+                        Result = svMsgBox.Dialog(
                             Me,
-                            _Msg_Dup & d1 & _Msg_to_ & d2,
+                            _Msg_Dup & sourcePath & _Msg_to_ & destPath,
                             _Msg_Cap,
                             MessageBoxEx.Buttons.RetryIgnoreCancel,
                             MessageBoxIcon.Exclamation,
@@ -125,13 +125,13 @@ Partial Public Class Form_Main
 
                         ' Any answer other than 名前修正 is returned unchanged as the raw dialog
                         ' value.
-                        If fnfResult = 4 Then   '名前修正
+                        If Result = 4 Then   '名前修正
 
                             'ファイル名変更
                             Dim dc As Integer
-                            Dim dirName As String = Path.GetDirectoryName(d2)
-                            Dim fileName As String = Path.GetFileNameWithoutExtension(d2)
-                            Dim ext As String = Path.GetExtension(d2)
+                            Dim dirName As String = Path.GetDirectoryName(destPath)
+                            Dim fileName As String = Path.GetFileNameWithoutExtension(destPath)
+                            Dim ext As String = Path.GetExtension(destPath)
                             Dim extFormat As String
 
                             ' The suffix format depends on whether the target has an extension. A
@@ -147,12 +147,12 @@ Partial Public Class Form_Main
                                 If (attr And FileAttributes.Directory) Then
 
                                     For dc = 2 To 999
-                                        ' d2 is ByRef, so the caller receives the numbered name
+                                        ' destPath is ByRef, so the caller receives the numbered name
                                         ' actually used. extFormat builds the suffix between the base
                                         ' name and the extension.
-                                        d2 = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
-                                        If Directory.Exists(d2) = False Then
-                                            Directory.Move(d1, d2)
+                                        destPath = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
+                                        If Directory.Exists(destPath) = False Then
+                                            Directory.Move(sourcePath, destPath)
                                             Exit For
                                         End If
                                     Next
@@ -160,9 +160,9 @@ Partial Public Class Form_Main
                                 Else
 
                                     For dc = 2 To 999
-                                        d2 = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
-                                        If File.Exists(d2) = False Then
-                                            File.Move(d1, d2)
+                                        destPath = Path.Combine(dirName, fileName & String.Format(extFormat, dc) & ext)
+                                        If File.Exists(destPath) = False Then
+                                            File.Move(sourcePath, destPath)
                                             Exit For
                                         End If
                                     Next
@@ -172,11 +172,11 @@ Partial Public Class Form_Main
                                 ' The loop counter reaches 1000 only when every suffix from 2 to 999
                                 ' is taken, so this gives 0 after a numbered move and 5 when no free
                                 ' name was found.
-                                fnfResult = Convert.ToInt32(dc > 999) * 5   'boolを0 or 1に変換 (中止 or 失敗)
+                                Result = Convert.ToInt32(dc > 999) * 5   'boolを0 or 1に変換 (中止 or 失敗)
                             Catch
                                 ' A failed numbered move (a lock, or a folder of that name for a file)
                                 ' counts as a failure, like no free name.
-                                fnfResult = 5
+                                Result = 5
                             End Try
 
                         End If
@@ -193,7 +193,7 @@ Partial Public Class Form_Main
                                       _MessageBoxSound)
 
                         ' 2 means stop, the same as the stop results of the other handlers.
-                        fnfResult = 2
+                        Result = 2
 
                         Using sw As New StreamWriter(_Err_File, True, Encoding.UTF8)
                             sw.WriteLine(Now() & vbTab & "NameUpdate" & vbTab & ioEx.Message)
@@ -206,7 +206,7 @@ Partial Public Class Form_Main
                 WinMessage.Clear(Me, 100)
                 ListView.BeginUpdate()
 
-                Return fnfResult
+                Return Result
 
             End If
             Return 1
@@ -215,8 +215,8 @@ Partial Public Class Form_Main
             If _List_ChckMode Then
                 ListView.EndUpdate()
                 Dim svMsgBox As New MessageBoxEx
-                fnfResult = svMsgBox.Dialog(Me, _
-                                            _Msg_Uae & d1 & _Msg_Nxt, _
+                Result = svMsgBox.Dialog(Me, _
+                                            _Msg_Uae & sourcePath & _Msg_Nxt, _
                                             _Msg_Cap, _
                                             MessageBoxEx.Buttons.CenterYesNo, _
                                             MessageBoxIcon.Exclamation, _
@@ -228,7 +228,7 @@ Partial Public Class Form_Main
                 WinMessage.Clear(Me, 100)
                 ListView.BeginUpdate()
 
-                Return fnfResult - 5
+                Return Result - 5
             End If
             Return 1
 
@@ -434,7 +434,7 @@ Partial Public Class Form_Main
         Dim swF As Boolean
         Dim Selected As Boolean
         Dim Title As String
-        Dim anything As String
+        Dim fileName As String
         Dim src As String
         Dim dest As String
         Dim index As Integer
@@ -480,24 +480,24 @@ Partial Public Class Form_Main
         Form = New Form_F2
         src = lsv.Items(index).Text
         dest = ""
-        anything = Path.GetFileName(src)
+        fileName = Path.GetFileName(src)
 
         Form.Text = Title
         Form.ToolTip.Active = Me.ToolTip.Active
 
-        ' anything goes in as the current name and is read back after OK as the new name. Selected
+        ' fileName goes in as the current name and is read back after OK as the new name. Selected
         ' tells whether that name already includes an extension.
-        Form.Show(Me, anything, Selected, _ClipboardMonitor)
+        Form.Show(Me, fileName, Selected, _ClipboardMonitor)
         Me.Update()
 
         If Form.DialogResult = DialogResult.OK Then
 
             If Selected Then    'ファイル名部分が指定されている場合
-                dest = Path.Combine(Path.GetDirectoryName(src), anything)
+                dest = Path.Combine(Path.GetDirectoryName(src), fileName)
             Else                'ファイル名が指定されていない場合
                 ' For example, src C:\a\old.txt with "new" and no extension given becomes
                 ' C:\a\new.txt.
-                dest = Path.Combine(Path.GetDirectoryName(src), anything & Path.GetExtension(src))
+                dest = Path.Combine(Path.GetDirectoryName(src), fileName & Path.GetExtension(src))
             End If
 
             Do
@@ -589,7 +589,7 @@ Partial Public Class Form_Main
         End If
 
         Dim attr0 As Integer
-        Dim anyThing As String
+        Dim itemName As String
         Dim Form As Form_F3
         Dim attrColor As System.Drawing.Color
         Dim totalI As New List(Of Integer)
@@ -600,12 +600,11 @@ Partial Public Class Form_Main
         Dim Result As Integer
         Dim attr As FileAttributes
         Dim selectedFile As String
-        Dim e As Exception
         Dim sMsg As String
 
         ' With several items, a missing one asks whether to continue. With a single item the
         ' notice is OK-only, returns 7, and the method exits.
-        svF = CBool(lsv.SelectedItems.Count <> 1)
+        svF = lsv.SelectedItems.Count <> 1
 
         For Each lvi In lsv.SelectedItems
             If PathExists(lvi.Text) = False Then
@@ -630,16 +629,16 @@ Partial Public Class Form_Main
             attr0 = CInt(File.GetAttributes(totalF(0)))
             ' &H17 keeps ReadOnly, Hidden, System and Directory from the current attributes.
             attr0 = attr0 And &H17
-            anyThing = Path.GetFileName(totalF(0)).TrimStart
+            itemName = Path.GetFileName(totalF(0)).TrimStart
         Else
             ' With several items -1 is passed, and the text shows the count instead. For example,
             ' 1234 items format as "1,234" with ###,##0.
             attr0 = -1
-            anyThing = String.Format("{0:###,##0} 個の項目が選択されています。", totalF.Count)
+            itemName = String.Format("{0:###,##0} 個の項目が選択されています。", totalF.Count)
         End If
 
         Form = New Form_F3
-        Form.Show(Me, anyThing, attr0)
+        Form.Show(Me, itemName, attr0)
         Me.Update()
 
         If Form.DialogResult = DialogResult.OK Then
@@ -659,8 +658,7 @@ Partial Public Class Form_Main
                     ' swI is advanced on failure too, so it keeps pointing at the list index of
                     ' the current path.
                     swI += 1
-                    e = ex
-                    sMsg = String.Format("  ( {0} ) ", e.Message.Trim) & vbCr & vbCr & selectedFile
+                    sMsg = String.Format("  ( {0} ) ", ex.Message.Trim) & vbCr & vbCr & selectedFile
                     ShowWarningMessage("属性の変更に失敗しました。", sMsg, _App_Name)
                 End Try
             Next

@@ -243,9 +243,9 @@ Partial Public Class Form_Main
         intSts = WritePrivateProfileString("Mode", "ChckMode", _List_ChckMode.ToString, _ini_File)
 
         ' These write True or False, matching what iniLoad parses for the same keys.
-        intSts = WritePrivateProfileString("Attributes", "ReadOnly", Convert.ToBoolean(_AttrType(0) = 1).ToString, _ini_File)
-        intSts = WritePrivateProfileString("Attributes", "Hidden", Convert.ToBoolean(_AttrType(1) = 2).ToString, _ini_File)
-        intSts = WritePrivateProfileString("Attributes", "System", Convert.ToBoolean(_AttrType(2) = 4).ToString, _ini_File)
+        intSts = WritePrivateProfileString("Attributes", "ReadOnly", (_AttrType(0) = 1).ToString, _ini_File)
+        intSts = WritePrivateProfileString("Attributes", "Hidden", (_AttrType(1) = 2).ToString, _ini_File)
+        intSts = WritePrivateProfileString("Attributes", "System", (_AttrType(2) = 4).ToString, _ini_File)
 
         intSts = WritePrivateProfileString("Log", "LogFileMaxSize", _LogFileMaxSize.ToString, _ini_File)
         intSts = WritePrivateProfileString("Log", "LogFileLeaveCount", _LogFileLeaveCount.ToString, _ini_File)
@@ -455,16 +455,16 @@ Partial Public Class Form_Main
 
     <DebuggerStepThrough()>
     Private Sub ModeLamp_Control()
-        ' Any display mode other than 1 or 2 leaves both lamps off.
-        Lbl_Mode_Lamp_1.Enabled = (_Lsv_DisplayMode = 1)
-        Lbl_Mode_Lamp_2.Enabled = (_Lsv_DisplayMode = 2)
+        ' Any display mode other than Smart or Path leaves both lamps off.
+        Lbl_Mode_Lamp_1.Enabled = (_Lsv_DisplayMode = _DisplayMode.Smart)
+        Lbl_Mode_Lamp_2.Enabled = (_Lsv_DisplayMode = _DisplayMode.Path)
     End Sub
     ''' <summary>
     ''' 実行ボタンのコントロール
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub Btn_Exec_Control()
-        Dim intSts As Boolean
+        Dim state As Boolean
         Dim FilTyp As Integer
         ' Extension choice 3 is treated as type 20, which needs both texts.
         If Cmb_Ext.SelectedIndex = 3 Then
@@ -478,17 +478,17 @@ Partial Public Class Form_Main
                     ' Types 20 and 30 need two non-empty texts that differ. Types 10, 11, 21 and
                     ' 31 need only the first. Any other type is enabled whenever the list has
                     ' items.
-                    intSts = (Cmb_Text_1.Text.Length > 0 AndAlso Cmb_Text_2.Text.Length > 0) _
+                    state = (Cmb_Text_1.Text.Length > 0 AndAlso Cmb_Text_2.Text.Length > 0) _
                         And Cmb_Text_1.Text <> Cmb_Text_2.Text
                 Case 10, 11, 21, 31
-                    intSts = Cmb_Text_1.Text.Length > 0
+                    state = Cmb_Text_1.Text.Length > 0
                 Case Else
-                    intSts = True
+                    state = True
             End Select
         Else
-            intSts = False
+            state = False
         End If
-        Btn_Exec_Control(CBool(intSts))
+        Btn_Exec_Control(state)
 
     End Sub
     ''' <summary>

@@ -137,7 +137,7 @@ Partial Public Class Form_Main
     '       _Lsv_DisplayMode = 2 .. Pathモードでの計算。（常に_Lsv_DisplayRows行は表示される）
     '-----------------------------------------------------------------------
     Private Sub Lsv_DisplayMode_Control(update As Boolean)
-      If _Lsv_DisplayMode = 0 Then Return
+      If _Lsv_DisplayMode = _DisplayMode.Origin Then Return
       ModeLamp_Control()
       ' The handler is detached so the width changes below do not re-enter
       ' ListView_ColumnWidthChanged. It is attached again at the end, so no early return may be
@@ -146,7 +146,7 @@ Partial Public Class Form_Main
       If update Then ListView.BeginUpdate()
       With ListView
         If .Columns(2).Width <> _Lsv_Col2_Width Then .Columns(2).Width = _Lsv_Col2_Width
-        If _Lsv_DisplayMode = 1 Then
+        If _Lsv_DisplayMode = _DisplayMode.Smart Then
           ' Example: Height 300, MinUnused_H 25, row height 17 gives 275 \ 17 = 16 rows. If all
           ' items fit, no vertical scrollbar appears and the narrower frame allowance is used.
           _Lsv_DisplayRows = (.Height - _Lsv_MinUnused_H) \ _Lsv_Row_Height      'セット可能行数（スクロールバー表示なし）

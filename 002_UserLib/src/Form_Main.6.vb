@@ -223,7 +223,7 @@ Partial Public Class Form_Main
 		For cnt = 0 To _Lsv_FontSize.Count - 1
 			' Once a size reaches 10 one more character is kept for every later entry, since idx
 			' is not reset; 12 gives "     12.00 pt" and the last 11 characters "   12.00 pt".
-			If _Lsv_FontSize(cnt) >= 10 Then idx = "     0.00 pt".Length - 1
+			If _Lsv_FontSize(cnt) >= 10 Then idx = fmt.Length - 1
 			size = _Lsv_FontSize(cnt).ToString (fmt)
 			size = size.Substring (size.Length - idx)
 
@@ -332,14 +332,14 @@ Partial Public Class Form_Main
 					_MessageBoxSound)
 				msg.Dispose
 
-				' 6 and 7 are the Yes and No results, relabelled as the two buttons above; Cancel
+				' Yes and No are the two buttons relabelled above; Cancel
 				' keeps the log as it is, so the prompt comes back at the next start.
 				Select Case result
-					Case 6 ' [初期化]ボタン
+					Case MsgBoxResult.Yes ' [初期化]ボタン
 						Using sw As IO.StreamWriter = New IO.StreamWriter(_Log_File, False, System.Text.Encoding.UTF8)
 						End Using
 
-					Case 7 ' [整理]ボタン
+					Case MsgBoxResult.No ' [整理]ボタン
 						If System.IO.File.Exists(_TempFile) Then System.IO.File.Delete (_TempFile)
 						' File.Move throws if the target exists, which is why any leftover
 						' _TempFile is deleted first.
@@ -408,7 +408,7 @@ Partial Public Class Form_Main
 
 		If _BeforeScrollBarWidth <> WScrollBar Then Cmb_ButtonControl()
 
-		If _Lsv_DisplayMode <> 0 Then
+		If _Lsv_DisplayMode <> _DisplayMode.Origin Then
 
 			' When the scroll bar got narrower and the list client area is still narrower than its
 			' frame, the layout waits 500 ms instead of running now.
@@ -510,8 +510,6 @@ Partial Public Class Form_Main
 	
 	Private Sub Me_KeyDown (sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
-		Dim chcFlg As Boolean = True
-
 		If e.KeyCode = Keys.F1 Then
 			e.Handled = True
 			ShowSettings (e.Alt)
@@ -526,11 +524,10 @@ Partial Public Class Form_Main
 			End If
 
 		ElseIf e.Control Then
-			' Xor with True just flips the setting.
 			If e.KeyCode = Keys.H Then
 				e.Handled = True
 				e.SuppressKeyPress = True
-				_UseHideSelection = _UseHideSelection Xor chcFlg
+				_UseHideSelection = Not _UseHideSelection
 				ListView.HideSelection = _UseHideSelection
 			End If
 			' Any Ctrl combination ends here, so the shortcut keys below act only without Ctrl.
@@ -558,7 +555,7 @@ Partial Public Class Form_Main
 			' The first seven keys map their index straight to the function value; later keys are
 			' mapped by key code.
 			If idx <= 6 Then
-				Cmb_File.SelectedValue = CInt (idx)
+				Cmb_File.SelectedValue = idx
 			Else
 				Select Case e.KeyCode
 					Case Keys.R : Cmb_File.SelectedValue = 20
@@ -736,8 +733,6 @@ Partial Public Class Form_Main
 	
 	Private Sub ListView_KeyDown (sender As Object, e As KeyEventArgs) Handles ListView.KeyDown
 
-		Dim chcFlg As Boolean = True
-
 		With ListView
 			' With an empty list, or on the Alt key, every key is swallowed.
 			If (.Items.Count = 0) OrElse (e.KeyCode = Keys.Menu) Then
@@ -862,7 +857,7 @@ Partial Public Class Form_Main
 					ShowOnlyResults
 
 				Case Keys.Control Or Keys.M
-					_ClipboardMonitor = _ClipboardMonitor Xor chcFlg
+					_ClipboardMonitor = Not _ClipboardMonitor
 
 			End Select
 		End With

@@ -73,10 +73,10 @@ Partial Public Class Form_Main
         ' A drop on the form but outside the list is cancelled, so other controls on the form
         ' never receive the files. Drops outside the form go on to the external target.
         If e.Action = DragAction.Drop Then
-            Dim screenPoint As Point = PointToClient(System.Windows.Forms.Cursor.Position)
-            If ClientRectangle.Contains(screenPoint) Then
-                screenPoint = ListView.PointToClient(System.Windows.Forms.Cursor.Position)
-                If Not ListView.ClientRectangle.Contains(screenPoint) Then
+            Dim clientPoint As Point = PointToClient(System.Windows.Forms.Cursor.Position)
+            If ClientRectangle.Contains(clientPoint) Then
+                clientPoint = ListView.PointToClient(System.Windows.Forms.Cursor.Position)
+                If Not ListView.ClientRectangle.Contains(clientPoint) Then
                     e.Action = DragAction.Cancel
                 Else
                     _Lsv_InnerDrop = True
@@ -108,12 +108,12 @@ Partial Public Class Form_Main
         Dim clr As Color
         Dim pt As New Point(e.X, e.Y)
         With ListView
-            Dim screenPoint As Point = .PointToClient(pt)
+            Dim clientPoint As Point = .PointToClient(pt)
             ' Auto-scroll only applies when there are more items than visible rows. Hovering in
             ' the header band scrolls up one row, and hovering over the last row scrolls down one
             ' row.
             If _Lsv_DisplayRows < .Items.Count Then
-                If screenPoint.Y < _Lsv_LabelHeight Then
+                If clientPoint.Y < _Lsv_LabelHeight Then
                     Index = .TopItem.Index
                     If Index <> _Lsv_PrevIndex Then
                         Lsv_Dragcolor_Change(_Lsv_PrevIndex, clr)
@@ -122,10 +122,10 @@ Partial Public Class Form_Main
                         scroll = True
                         ' In the half of the band nearer the rows, a 200 ms pause slows scrolling.
                         ' With a 24-pixel header, Y 13 to 23 is slow and Y 0 to 12 is fast.
-                        toBottom = (screenPoint.Y > _Lsv_LabelHeight \ 2)
+                        toBottom = (clientPoint.Y > _Lsv_LabelHeight \ 2)
                         _Lsv_PrevIndex = Index - 1
                     End If
-                ElseIf screenPoint.Y > .ClientRectangle.Height - _Lsv_Row_Height Then
+                ElseIf clientPoint.Y > .ClientRectangle.Height - _Lsv_Row_Height Then
                     ' This is the index of the last fully visible row.
                     Index = .TopItem.Index + _Lsv_DisplayRows - 1
                     If Index <> _Lsv_PrevIndex Then
@@ -133,7 +133,7 @@ Partial Public Class Form_Main
                     End If
                     If Index < .Items.Count - 1 Then
                         scroll = True
-                        toBottom = (screenPoint.Y < .ClientRectangle.Height - _Lsv_Row_Height \ 2)
+                        toBottom = (clientPoint.Y < .ClientRectangle.Height - _Lsv_Row_Height \ 2)
                         _Lsv_PrevIndex = Index + 1
                     End If
                 End If
@@ -152,7 +152,7 @@ Partial Public Class Form_Main
                 End If
             End If
             Dim sel As ListViewItem
-            sel = .GetItemAt(screenPoint.X, screenPoint.Y)
+            sel = .GetItemAt(clientPoint.X, clientPoint.Y)
             If sel IsNot Nothing Then
                 ' The first hover only turns on the drag state. Later, moving to another row
                 ' clears the previous highlight.
@@ -165,7 +165,7 @@ Partial Public Class Form_Main
                 Lsv_Dragcolor_Change(_Lsv_PrevIndex, _BackColorSuccess)
             ' Empty space inside the list clears the highlight. Points outside the list leave it
             ' as it is.
-            ElseIf .ClientRectangle.Contains(screenPoint) Then
+            ElseIf .ClientRectangle.Contains(clientPoint) Then
                 Lsv_Dragcolor_Change(_Lsv_PrevIndex, clr)
             End If
         End With
@@ -177,8 +177,8 @@ Partial Public Class Form_Main
 
         With ListView
             Dim pt As New Point(e.X, e.Y)
-            Dim screenPoint As Point = .PointToClient(pt)
-            Dim sel As ListViewItem = .GetItemAt(screenPoint.X, screenPoint.Y)
+            Dim clientPoint As Point = .PointToClient(pt)
+            Dim sel As ListViewItem = .GetItemAt(clientPoint.X, clientPoint.Y)
             Dim Spos As Integer
             If sel IsNot Nothing Then
                 ' When the drop target is itself selected and the selection is one unbroken run,
@@ -213,7 +213,7 @@ Partial Public Class Form_Main
             If sel Is Nothing Then
                 ' A drop that hits no row goes to the top when it lands in the header band, and to
                 ' the end otherwise.
-                If screenPoint.Y < _Lsv_LabelHeight Then
+                If clientPoint.Y < _Lsv_LabelHeight Then
                     index = 0
                 Else
                     index = .Items.Count
@@ -378,10 +378,8 @@ Partial Public Class Form_Main
     End Sub
 
     Private Sub StripMenu_ToggleSelection_Click(sender As Object, e As EventArgs) Handles StripMenu_ToggleSelection.Click
-        Dim trueValue As Boolean = True
         For Each sel As ListViewItem In ListView.Items
-            ' Xor True inverts each item's selection.
-            sel.Selected = sel.Selected Xor trueValue
+            sel.Selected = Not sel.Selected
         Next
     End Sub
 
@@ -515,7 +513,7 @@ Partial Public Class Form_Main
             ' This marks that the tooltip was switched on here, so MouseLeave switches it off
             ' again and restores the normal style.
             _onToolTipActive = True
-            ToolTip.InitialDelay = _MaxNumberCount
+            ToolTip.InitialDelay = 50
             ToolTip.IsBalloon = True
             ToolTip.Active = True
         End If
@@ -574,7 +572,7 @@ Partial Public Class Form_Main
     ''' <summary>ビュー・モードランプをクリックしたときの設定</summary>
     Private Sub Lbl_Mode_Lamp_MouseClick(sender As Object, e As MouseEventArgs) Handles Lbl_Mode_Lamp_1.MouseClick, Lbl_Mode_Lamp_2.MouseClick
         If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
-        _Lsv_DisplayMode = 0
+        _Lsv_DisplayMode = _DisplayMode.Origin
         ModeLamp_Control()
     End Sub
 
@@ -689,7 +687,7 @@ Partial Public Class Form_Main
         End If
     End Sub
 
-    Private zeroValue As Boolean
+    Private _BackslashTyped As Boolean
 
     ''' <summary>キー入力による処理設定</summary>
     Private Sub Cmb_Text_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Cmb_Text_1.KeyPress, Cmb_Text_2.KeyPress
@@ -698,11 +696,11 @@ Partial Public Class Form_Main
         ' Any other key resets the pending backslash.
         If Cmb_Ext.SelectedIndex = 3 Then
             If e.KeyChar = "\"c Then
-                zeroValue = True
+                _BackslashTyped = True
             Else
-                If zeroValue Then
+                If _BackslashTyped Then
                     If e.KeyChar = "0"c Then
-                        zeroValue = False
+                        _BackslashTyped = False
                         _ChangeCancelFlag = True
                         cmb.Text = "\0"
                         cmb.SelectAll()
@@ -711,10 +709,10 @@ Partial Public Class Form_Main
                         Exit Sub
                     End If
                 End If
-                zeroValue = False
+                _BackslashTyped = False
             End If
         Else
-            zeroValue = False
+            _BackslashTyped = False
         End If
 
         Select Case e.KeyChar

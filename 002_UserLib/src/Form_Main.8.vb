@@ -94,13 +94,13 @@ Partial Public Class Form_Main
     '
     '元に戻すインデックスタイプ
     '
-    If _Lsv_DisplayMode <> 1 Then Exit Sub
+    If _Lsv_DisplayMode <> _DisplayMode.Smart Then Exit Sub
     '
     If e.Button = MouseButtons.Right Then
       '
       'Col.2幅を復元
       '
-      _Lsv_DisplayMode = 0
+      _Lsv_DisplayMode = _DisplayMode.Origin
       ModeLamp_Control()
 
       ' Detached so the width changes below do not run ListView_ColumnWidthChanged. It is attached
@@ -123,7 +123,7 @@ Partial Public Class Form_Main
     '
     'インデックスタイプ
     '
-    _Lsv_DisplayMode = 1
+    _Lsv_DisplayMode = _DisplayMode.Smart
     Lsv_DisplayMode_Control(True)
     ListView.Select()
   End Sub
@@ -132,7 +132,7 @@ Partial Public Class Form_Main
     '
     '元に戻す履歴タイプ
     '
-    _Lsv_DisplayMode = 2
+    _Lsv_DisplayMode = _DisplayMode.Path
     Lsv_DisplayMode_Control(True)
     ListView.Select()
   End Sub
@@ -237,7 +237,7 @@ Partial Public Class Form_Main
     '実行
     '
     Dim tList As List(Of String)
-    Dim tSR As StreamWriter
+    Dim tUndoSW As StreamWriter
     Dim tPathName As String
     Dim tDirectoryName As String
     Dim tFileName As String
@@ -282,7 +282,7 @@ Partial Public Class Form_Main
     '
     Lsv_BackColor_Clear()
     '
-    tSR = New StreamWriter(_UndoFile, False, Encoding.UTF8)     ' Undoファイル
+    tUndoSW = New StreamWriter(_UndoFile, False, Encoding.UTF8)     ' Undoファイル
     Try
       '
       'モード種別　保存
@@ -294,7 +294,7 @@ Partial Public Class Form_Main
       End If
       ' The first line of the undo file is the mode number, -1 for an extension replace run. Both
       ' readers skip it as a header.
-      tSR.WriteLine(tModeNo)
+      tUndoSW.WriteLine(tModeNo)
       '
       '正常終了個数初期化
       '
@@ -339,7 +339,7 @@ Partial Public Class Form_Main
               If tFileName.Length <> 0 Then
                 ' Only the first character of the whole name is raised, e.g. "MY file" becomes "My
                 ' file", unlike ProperCase which raises each word.
-                Mid(tFileName, 1, 1) = StrConv(CStr(tFileName.Substring(0, 1)), VbStrConv.Uppercase)
+                Mid(tFileName, 1, 1) = StrConv(tFileName.Substring(0, 1), VbStrConv.Uppercase)
               End If
 
             Case 5, 6     ' 日時付与
@@ -432,7 +432,7 @@ Partial Public Class Form_Main
           '
           If (tPathName = tList.Item(tIndex)) Then                ' 変化なし
             If (tPathName <> tItem.Text) Then                        ' 変化あり
-              tSR.WriteLine("*" & vbTab & tItem.Text & vbTab & tPathName)
+              tUndoSW.WriteLine("*" & vbTab & tItem.Text & vbTab & tPathName)
               '=== ファイル名以外のフルパス更新対象取り込み
               tItem.SubItems(0).Text = tPathName
             End If
@@ -447,7 +447,7 @@ Partial Public Class Form_Main
             Select Case tRslt
               Case 0                ' 変更
                 '履歴書込み
-                tSR.WriteLine(tItem.ImageIndex & vbTab & tItem.Text & vbTab & tPathName)
+                tUndoSW.WriteLine(tItem.ImageIndex & vbTab & tItem.Text & vbTab & tPathName)
                 If (tItem.ImageIndex <> 0) Then
                   For tCnt = tIndex + 1 To tList.Count - 1
                     ' Only entries directly after this one whose paths start with its old path
@@ -497,9 +497,9 @@ Partial Public Class Form_Main
       '
       Lbl_Items.Text = String.Format(_LblItemsFormat, ListView.Items.Count)
     Finally
-      If Not IsNothing(tSR) Then
-        tSR.Close()
-        tSR = Nothing
+      If Not IsNothing(tUndoSW) Then
+        tUndoSW.Close()
+        tUndoSW = Nothing
       End If
     End Try
     '
@@ -637,8 +637,8 @@ Partial Public Class Form_Main
 
     Dim tBuf As String
     Dim tModeNo As Integer
+    Dim tRslt As Integer
     Dim tCnt As Integer
-    Dim tDummy As Integer
     Dim tParentNo As Integer
     Dim tTotalCnt As Integer
     '
@@ -716,10 +716,10 @@ Partial Public Class Form_Main
           Else
             '===== ファイル名を変更前の名前に
             Do
-              tCnt = NameUpdate(tList.Item(tIndex), tBufArray(1), True)
-            Loop While (tCnt = 4)
+              tRslt = NameUpdate(tList.Item(tIndex), tBufArray(1), True)
+            Loop While (tRslt = 4)
             '
-            Select Case tCnt
+            Select Case tRslt
               ' Exit Do leaves the outer read loop, since the retry loop has already closed, so a
               ' cancel ends the whole undo.
               Case 3                                ' キャンセル
@@ -727,8 +727,8 @@ Partial Public Class Form_Main
             End Select
             '
             If (_List_ChckMode <> 0) Then
-              Lsv_Set(tCnt, tItem, tBufArray)
-              Select Case tCnt
+              Lsv_Set(tRslt, tItem, tBufArray)
+              Select Case tRslt
                 Case 0
                   tTotalCnt += 1
                   Lsv_BackColor_Set(tItem, _BackColorUndo)
@@ -744,15 +744,15 @@ Partial Public Class Form_Main
                 Case Else
 
               End Select
-            ElseIf tCnt = 0 Then
+            ElseIf tRslt = 0 Then
               tTotalCnt += 1
               If Not IsNothing(tItem) Then
                 tItem.Remove()
               End If
               If _LogFileWriting Then tSW.WriteLine(tBuf)
             Else
-              Lsv_Set(tCnt, tItem, tBufArray)
-              If (tCnt = 2) Then
+              Lsv_Set(tRslt, tItem, tBufArray)
+              If (tRslt = 2) Then
                 Lsv_BackColor_Set(tItem, _BackColorBreak)
                 Exit Do
               End If
@@ -760,12 +760,12 @@ Partial Public Class Form_Main
             End If
             '=== 親の状態
             tParentNo = Convert.ToInt32(tBufArray(0))
-            If (tCnt = 0) Then
+            If (tRslt = 0) Then
               If (tParentNo <> 0) Then
-                For tDummy = tIndex + 1 To tList.Count - 1
-                  If (tList.Item(tDummy).IndexOf(tList.Item(tIndex) & Path.DirectorySeparatorChar) <> 0) Then Exit For
-                  tList.Item(tDummy) = Replace(tList.Item(tDummy), tList.Item(tIndex), tBufArray(1), 1, 1)
-                Next tDummy
+                For tCnt = tIndex + 1 To tList.Count - 1
+                  If (tList.Item(tCnt).IndexOf(tList.Item(tIndex) & Path.DirectorySeparatorChar) <> 0) Then Exit For
+                  tList.Item(tCnt) = Replace(tList.Item(tCnt), tList.Item(tIndex), tBufArray(1), 1, 1)
+                Next tCnt
                 tParent = 0
               End If
 

@@ -292,7 +292,7 @@ Partial Public Class Form_Main
     ''' <summary> ListBoxDisplay行数 </summary>
     Private _Lsv_DisplayRows As Integer
     ''' <summary> ListBox表示モード </summary>
-    Private _Lsv_DisplayMode As Integer = 1
+    Private _Lsv_DisplayMode As Integer = _DisplayMode.Smart
     ''' <summary> ListBox標題行高さ </summary>
     Private _Lsv_LabelHeight As Integer
     ''' <summary> ListBox表示スペース横サイズ </summary>
