@@ -156,7 +156,7 @@ Partial Public Class Form_F1
 
 #Region "公開関数"
     Public Overloads Sub Show(Owner As System.Windows.Forms.IWin32Window, alt As Boolean)
-        Dim itemTop1 As Integer
+        Dim ItemIndex As Integer
         SuspendLayout()
         _Alt = alt
         Lbl_Emphasis.Text = _EmphasisText(Trk_Emphasis.Value)
@@ -173,42 +173,42 @@ Partial Public Class Form_F1
         End With
 
         If Log_CheckSize <= 4096 Then
-            itemTop1 = 0
+            ItemIndex = 0
         ElseIf Log_CheckSize >= 65536 Then
-            itemTop1 = 4
+            ItemIndex = 4
         Else
             ' Integer division comes before the log, and the log is rounded down, so in-between
             ' sizes fall to a smaller step. 16384 \ 4096 = 4 gives index 2, and 12288 \ 4096 = 3
             ' gives index 1.
-            itemTop1 = Convert.ToInt32(Math.Floor(Math.Log(Log_CheckSize \ 4096) / Math.Log(2)))
+            ItemIndex = Convert.ToInt32(Math.Floor(Math.Log(Log_CheckSize \ 4096) / Math.Log(2)))
         End If
-        Cmb_Size.SelectedIndex = itemTop1
+        Cmb_Size.SelectedIndex = ItemIndex
 
         If Log_LeaveCount <= 1 Then
-            itemTop1 = 0
+            ItemIndex = 0
         ElseIf Log_LeaveCount >= 5 Then
-            itemTop1 = 4
+            ItemIndex = 4
         Else
-            itemTop1 = Log_LeaveCount - 1
+            ItemIndex = Log_LeaveCount - 1
         End If
-        Cmb_Leave.SelectedIndex = itemTop1
+        Cmb_Leave.SelectedIndex = ItemIndex
 
         If Log_MaxCount <= 5 Then
-            itemTop1 = 0
+            ItemIndex = 0
         ElseIf Log_MaxCount >= 100 Then
-            itemTop1 = 4
+            ItemIndex = 4
         Else
             ' Finds the largest entry not above Log_MaxCount, parsed from the padded item text.
             ' The loop can end at 0, so 7 selects "5" and 30 selects "20".
-            itemTop1 = 4
+            ItemIndex = 4
             Do
-                If Log_MaxCount >= Convert.ToInt32(Cmb_Count.Items(itemTop1).ToString) Then
+                If Log_MaxCount >= Convert.ToInt32(Cmb_Count.Items(ItemIndex).ToString) Then
                     Exit Do
                 End If
-                itemTop1 -= 1
-            Loop While itemTop1 >= 1
+                ItemIndex -= 1
+            Loop While ItemIndex >= 1
         End If
-        Cmb_Count.SelectedIndex = itemTop1
+        Cmb_Count.SelectedIndex = ItemIndex
 
 
         Dim tcol As Color
@@ -230,8 +230,7 @@ Partial Public Class Form_F1
         Dim ifc As InstalledFontCollection
         ifc = New InstalledFontCollection
 
-        Dim fs = ifc.Families
-        For Each ff As FontFamily In fs
+        For Each ff As FontFamily In ifc.Families
             ' These extra fonts are listed only when installed. The fixed list is added in any
             ' case.
             If Array.IndexOf(efName, ff.Name) <> -1 Then
@@ -309,11 +308,9 @@ Partial Public Class Form_F1
         If pi IsNot Nothing Then
             HvCol = DirectCast(pi.GetValue(Owner, Nothing), Color)
         End If
-        Dim Devicename As String
         For Each t_obj As Control In TabControl.TabPages
             For Each t_obj2 As Control In t_obj.Controls
-                Devicename = t_obj2.GetType.Name
-                If Devicename = "CheckBoxSL" Then DirectCast(t_obj2, CheckBoxSL).HoverColor = HvCol
+                If t_obj2.GetType.Name = "CheckBoxSL" Then DirectCast(t_obj2, CheckBoxSL).HoverColor = HvCol
             Next
         Next
         TabControl.SelectedTabColor = HvCol

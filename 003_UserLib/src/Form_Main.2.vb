@@ -193,7 +193,7 @@ Partial Public Class Form_Main
     '------------
     '日付属性書換
     '------------
-    Private Function DateUpdate(Fpath As String, d1 As DateTime, d2 As DateTime, state As Boolean) As Integer
+    Private Function DateUpdate(Fpath As String, NewCreationTime As DateTime, NewLastWriteTime As DateTime, state As Boolean) As Integer
         Dim IsReadOnly As Boolean
         Dim info As New FileInfo(Fpath)
         ' FileInfo.Attributes is -1 when the path no longer exists, so a missing file or folder is
@@ -214,7 +214,7 @@ Partial Public Class Form_Main
         End If
         ' Only touches the entry when a checked date actually differs. IsReadOnly is used first as
         ' a "change needed" flag and later as "restore the read-only bit".
-        If (Chk_Make.Checked AndAlso info.CreationTime <> d1) OrElse (Chk_Repl.Checked AndAlso info.LastWriteTime <> d2) Then
+        If (Chk_Make.Checked AndAlso info.CreationTime <> NewCreationTime) OrElse (Chk_Repl.Checked AndAlso info.LastWriteTime <> NewLastWriteTime) Then
             IsReadOnly = True
         Else
             ' -1 means nothing was changed because both checked dates already match.
@@ -223,8 +223,8 @@ Partial Public Class Form_Main
         Try
             If info.Attributes And IO.FileAttributes.Directory Then
                 Dim info1 As New DirectoryInfo(Fpath)
-                If Chk_Make.Checked Then info1.CreationTime = d1
-                If Chk_Repl.Checked Then info1.LastWriteTime = d2
+                If Chk_Make.Checked Then info1.CreationTime = NewCreationTime
+                If Chk_Repl.Checked Then info1.LastWriteTime = NewLastWriteTime
             Else
                 ' A read-only file has its bit cleared before the time setters run, and the flag
                 ' then records whether it must be set again.
@@ -234,8 +234,8 @@ Partial Public Class Form_Main
                     IsReadOnly = False
                 End If
                 Try
-                    If Chk_Make.Checked Then info.CreationTime = d1
-                    If Chk_Repl.Checked Then info.LastWriteTime = d2
+                    If Chk_Make.Checked Then info.CreationTime = NewCreationTime
+                    If Chk_Repl.Checked Then info.LastWriteTime = NewLastWriteTime
                 Finally
                     ' Runs also when a setter throws, so the read-only bit is never left cleared.
                     If IsReadOnly Then info.IsReadOnly = True

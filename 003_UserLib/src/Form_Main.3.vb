@@ -20,17 +20,17 @@ Partial Public Class Form_Main
       End If
 
       Dim ItemPath As String = .SelectedItems(0).Text
-      Dim FileInfoType As New FileInfo(ItemPath)
+      Dim ItemInfo As New FileInfo(ItemPath)
       Dim ItemId As Integer = .SelectedIndices(0)
       '一項目のみの処理についてアイテムの外観を元に戻し
       .Items(ItemId).Selected = False
       ' An attribute value of -1 is treated as the path no longer existing.
-      If FileInfoType.Attributes = CType(-1, FileAttributes) Then
+      If ItemInfo.Attributes = CType(-1, FileAttributes) Then
         ShowFnfMessage(ItemPath, False)
         .Items(ItemId).Selected = True
         Return
       End If
-      Dim IsFolder As Boolean = ((FileInfoType.Attributes And FileAttributes.Directory) <> 0)
+      Dim IsFolder As Boolean = ((ItemInfo.Attributes And FileAttributes.Directory) <> 0)
       Dim Caption As String = ""
       If IsFolder Then
         Caption = "フォルダ名の変更"
@@ -243,16 +243,16 @@ Partial Public Class Form_Main
     If Not _DateTimeValueChangeFlag Then Return
     _DateTimeValueChangeFlag = False
     Dim DateTimeTextString As String = ""
-    Dim DateTimeText As DateTime = DateTime.Parse(Pck_Date.Text.TrimStart(CType(Nothing, Char())) + " " + _
+    Dim DateTimeValue As DateTime = DateTime.Parse(Pck_Date.Text.TrimStart(CType(Nothing, Char())) + " " + _
                                                   Pck_Time.Text.TrimStart(CType(Nothing, Char())))
-    DateTimeTextString = DateTimeText.ToString(_CmbDtLogFormat)
+    DateTimeTextString = DateTimeValue.ToString(_CmbDtLogFormat)
     Dim FindString As String = String.Format("text = '{0}'", DateTimeTextString)
     Dim FindData() As DataRow = _DateTimeChangeLog.Select(FindString)
     ' Duplicates are matched by formatted text. An existing entry is neither added again nor moved
     ' to the top.
     If FindData.Length = 0 Then
       Dim DataRowInsert As DataRow = _DateTimeChangeLog.NewRow()
-      DataRowInsert.Item("value") = DateTimeText
+      DataRowInsert.Item("value") = DateTimeValue
       DataRowInsert.Item("text") = DateTimeTextString
       _DateTimeChangeLog.Rows.InsertAt(DataRowInsert, 0)
       If _DateTimeChangeLog.Rows.Count > _DateTimeChangeLogMaxCount Then

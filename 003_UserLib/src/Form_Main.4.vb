@@ -268,14 +268,14 @@ Partial Public Class Form_Main
         Dim StyleEnabled As Boolean = Application.RenderWithVisualStyles
 
         ' DateTimePickerは前後のスペース数でPaddingを調節する
-        Dim mo1 As String = Pck_Date.CustomFormat.TrimStart
-        Dim mo2 As String = Pck_Time.CustomFormat.TrimStart
+        Dim DateCustomFormat As String = Pck_Date.CustomFormat.TrimStart
+        Dim TimeCustomFormat As String = Pck_Time.CustomFormat.TrimStart
         Dim v As Integer = Convert.ToInt32(StyleEnabled)
         ' Convert.ToInt32 turns True into 1 (not -1 as CInt does). With visual styles the date
         ' gets 3 leading spaces and the time 7; without them, 4 and 8. TrimStart above keeps
         ' repeated calls from piling up spaces.
-        Pck_Date.CustomFormat = New String(" "c, 4 - v) & mo1
-        Pck_Time.CustomFormat = New String(" "c, 8 - v) & mo2
+        Pck_Date.CustomFormat = New String(" "c, 4 - v) & DateCustomFormat
+        Pck_Time.CustomFormat = New String(" "c, 8 - v) & TimeCustomFormat
 
         ' 見栄えを調節する処理
         ' グラデーションはXP,Vista,7で使用可能
@@ -303,7 +303,7 @@ Partial Public Class Form_Main
 
         ' With a 17-pixel scroll bar, W is 1 and GrW is 0 under visual styles, or 1 without them.
         ' With a 21-pixel scroll bar, W is 5 and GrW is 8.
-        Dim W As Integer = SystemInformation.VerticalScrollBarWidth - 16
+        Dim W As Integer = SystemInformation.VerticalScrollBarWidth - _ScrollBarWidth
         Dim GrW As Integer
         If Application.RenderWithVisualStyles Then
             GrW = (W - 1) * 2
@@ -369,8 +369,8 @@ Partial Public Class Form_Main
 
     Private Sub Btn_Exec_Control()
         Dim state As Boolean
-        ' A nonzero _JobMode needs only a non-empty list.
-        If _JobMode <> 0 Then
+        ' A _JobMode other than None needs only a non-empty list.
+        If _JobMode <> EnumJobMode.None Then
             state = ListView.Items.Count <> 0
         Else
             state = ListView.Items.Count <> 0 AndAlso

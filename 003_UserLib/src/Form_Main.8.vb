@@ -9,7 +9,7 @@ Partial Public Class Form_Main
     Private Sub Btn_Exec_Click(sender As Object, e As EventArgs) Handles Btn_Exec.Click
         Dim Lines As New List(Of String)      ' Undoファイル (イメージ, パス, 変更前の作成・更新日時, 変更後の作成・更新日時)
         Dim Itm() As String
-        Dim C, M, d1, d2 As DateTime
+        Dim C, M, NewCreationTime, NewLastWriteTime As DateTime
         Dim Add As TimeSpan
         Dim Months, Sec, Rslt As Integer
         Dim Rand As New Random
@@ -44,18 +44,18 @@ Partial Public Class Form_Main
             M = IO.File.GetLastWriteTime(Item.Text)
             Select Case _JobMode
                 Case EnumJobMode.Rep        ' 作成日時を、更新日時に
-                    d1 = M
-                    d2 = M
+                    NewCreationTime = M
+                    NewLastWriteTime = M
                 Case EnumJobMode.Set        ' 更新日時を、作成日時に
-                    d1 = C
-                    d2 = C
+                    NewCreationTime = C
+                    NewLastWriteTime = C
                 Case Else                   ' 日付と時刻 (チェックされた側) を置き換えて調整値を加算
-                    d1 = DateTimeReplace(C).AddMonths(Months) + Add
-                    d2 = DateTimeReplace(M).AddMonths(Months) + Add
+                    NewCreationTime = DateTimeReplace(C).AddMonths(Months) + Add
+                    NewLastWriteTime = DateTimeReplace(M).AddMonths(Months) + Add
             End Select
 
             Do
-                Rslt = DateUpdate(Item.Text, d1, d2, Remove)
+                Rslt = DateUpdate(Item.Text, NewCreationTime, NewLastWriteTime, Remove)
             Loop While Rslt = 4
 
             Select Case Rslt

@@ -200,11 +200,11 @@ Partial Public Class Form_Main
 
     '---------------------------------------------------
     ' Vertical_Scroll_Width = 0 : 描画ちらつき時に使用
-    Private Const _ScrollBarWidth As Integer = 16
     ''' <summary>
     ''' Fixed at 16 pixels; as a constant it does not follow the system scroll bar width at other
     ''' display scales.
     ''' </summary>
+    Private Const _ScrollBarWidth As Integer = 16
     Private _BeforeScrollBarWidth As Integer    ' Flicker workaround
 
     '---------------------------------------------------<タブレット向けWorkaround>
