@@ -440,20 +440,20 @@ Public Class ButtonEx
             ' The pixel is read before anything is drawn, so it is the untouched background. Any
             ' later pixel that differs from it counts as ink.
             Dim bc As Color = bmp.GetPixel(0, 0)
-            Dim syi As New StringFormat
+            Dim sf As New StringFormat
             If (TextAlign And (ContentAlignment.BottomLeft Or ContentAlignment.MiddleLeft _
                Or ContentAlignment.TopLeft)) <> 0 Then
-                syi.Alignment = StringAlignment.Near
+                sf.Alignment = StringAlignment.Near
             ElseIf (TextAlign And (ContentAlignment.BottomCenter Or ContentAlignment.MiddleCenter _
                Or ContentAlignment.TopCenter)) <> 0 Then
-                syi.Alignment = StringAlignment.Center
+                sf.Alignment = StringAlignment.Center
             Else
-                syi.Alignment = StringAlignment.Far
+                sf.Alignment = StringAlignment.Far
             End If
-            syi.LineAlignment = StringAlignment.Center
-            syi.FormatFlags = StringFormatFlags.LineLimit
-            syi.HotkeyPrefix = Me.HotkeyPrefix
-            gg.DrawString(Me.Text, Me.Font, Brushes.White, New RectangleF(0.0F, 0.0F, w, h), syi)
+            sf.LineAlignment = StringAlignment.Center
+            sf.FormatFlags = StringFormatFlags.LineLimit
+            sf.HotkeyPrefix = Me.HotkeyPrefix
+            gg.DrawString(Me.Text, Me.Font, Brushes.White, New RectangleF(0.0F, 0.0F, w, h), sf)
             Dim bc2 As Integer = bc.ToArgb
             Dim u_first As Integer = -1
             Dim u_end As Integer = -1
@@ -483,10 +483,10 @@ Public Class ButtonEx
                 _AutoTextAdjust = qq - u_first
             End If
             'GDIオブジェクトの解放。
-            syi.Dispose()
+            sf.Dispose()
             gg.Dispose()
             bmp.Dispose()
-            syi = Nothing
+            sf = Nothing
             gg = Nothing
             bmp = Nothing
         Else

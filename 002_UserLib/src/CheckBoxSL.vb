@@ -824,7 +824,7 @@ Public Class CheckBoxSL
             Dim TextImageWidth As Integer = _DrawTextRectangle.Width
             Dim TextImageHeight As Integer = _DrawTextRectangle.Height
             Dim _tempTextImage As Bitmap = New Bitmap(TextImageWidth, TextImageHeight)
-            Dim g As Graphics = Graphics.FromImage(CType(_tempTextImage, Image))
+            Dim g As Graphics = Graphics.FromImage(_tempTextImage)
 
             'BackColorを取得する
             Dim BackColor As Color = _tempTextImage.GetPixel(0, 0)
@@ -949,7 +949,6 @@ Public Class CheckBoxSL
 #Region "処理部分"
     <DebuggerStepThrough()> _
     Private Sub CheckState_Update()
-        Dim AsChecked As Boolean = True
         Dim BackCheckValue As Boolean = _Checked
         Dim BackStateValue As Integer = CInt(_CheckState)
 
@@ -963,7 +962,7 @@ Public Class CheckBoxSL
             ' Two-state mode flips _Checked and maps False to Unchecked (0) and True to Checked
             ' (1). A control left Indeterminate counts as checked, so the next click makes it
             ' Unchecked.
-            _Checked = _Checked Xor AsChecked
+            _Checked = Not _Checked
             _CheckState = CType(Convert.ToInt32(_Checked), CheckState)
         End If
 
@@ -1043,15 +1042,15 @@ Public Class CheckBoxSL
         Dim MarkDrawPointX As Integer
         Dim MarkDrawPointY As Integer
 
-        Dim TextAlign As CheckBoxSL.Alignment = DirectCast(Me._CheckAlign, CheckBoxSL.Alignment)
+        Dim MarkAlign As CheckBoxSL.Alignment = Me._CheckAlign
         ' In right-to-left layout, Left and Right check alignment are swapped. Center stays as it
         ' is.
         If Me.RightToLeft = Windows.Forms.RightToLeft.Yes Then
-            Select Case TextAlign
+            Select Case MarkAlign
                 Case CheckBoxSL.Alignment.Left
-                    TextAlign = CheckBoxSL.Alignment.Right
+                    MarkAlign = CheckBoxSL.Alignment.Right
                 Case CheckBoxSL.Alignment.Right
-                    TextAlign = CheckBoxSL.Alignment.Left
+                    MarkAlign = CheckBoxSL.Alignment.Left
             End Select
         End If
 
@@ -1062,9 +1061,9 @@ Public Class CheckBoxSL
         Dim MarkFontState As Integer = Convert.ToInt32(_MarkFontState)
 
         If Me._FlatStyle = Windows.Forms.FlatStyle.Standard Then
-            If TextAlign = CheckBoxSL.Alignment.Left Then
+            If MarkAlign = CheckBoxSL.Alignment.Left Then
                 MarkDrawPointOriginX = Me._Padding.Left
-            ElseIf TextAlign = CheckBoxSL.Alignment.Center Then
+            ElseIf MarkAlign = CheckBoxSL.Alignment.Center Then
                 MarkDrawPointOriginX = Me._Padding.Left + ((Me.Width - Me._Padding.Horizontal - _DrawFocusBoxSize) \ 2)
             Else
                 MarkDrawPointOriginX = Me.Width - Me._Padding.Right - _DrawFocusBoxSize
@@ -1102,9 +1101,9 @@ Public Class CheckBoxSL
             End If
 
         Else
-            If TextAlign = CheckBoxSL.Alignment.Left Then
+            If MarkAlign = CheckBoxSL.Alignment.Left Then
                 MarkDrawPointOriginX = Me._Padding.Left
-            ElseIf TextAlign = CheckBoxSL.Alignment.Center Then
+            ElseIf MarkAlign = CheckBoxSL.Alignment.Center Then
                 MarkDrawPointOriginX = Me._Padding.Left + ((Me.Width - Me._Padding.Left - Me._Padding.Right - _Draw_MarkBoxSize) \ 2)
             Else
                 MarkDrawPointOriginX = Me.Width - Me._Padding.Right - _Draw_MarkBoxSize

@@ -51,38 +51,38 @@ Public Class ColorEx
 		sextant = Floor(hueTemp)
 		temp = hueTemp - sextant
 
-		Dim betweenoneandfive As Single
+		Dim middle As Single
 		If sextant Mod 2 = 0 Then
-			betweenoneandfive = V + (max * (temp - 0.5F))
+			middle = V + (max * (temp - 0.5F))
 		Else
-			betweenoneandfive = V - (max * (temp - 0.5F))
+			middle = V - (max * (temp - 0.5F))
 		End If
 
 		Select Case sextant
 			Case 0
 				cR = max + min
-				cG = betweenoneandfive
+				cG = middle
 				cB = min
 			Case 1
-				cR = betweenoneandfive
+				cR = middle
 				cG = max + min
 				cB = min
 			Case 2
 				cR = min
 				cG = max + min
-				cB = betweenoneandfive
+				cB = middle
 			Case 3
 				cR = min
-				cG = betweenoneandfive
+				cG = middle
 				cB = max + min
 			Case 4
-				cR = betweenoneandfive
+				cR = middle
 				cG = min
 				cB = max + min
 			Case 5
 				cR = max + min
 				cG = min
-				cB = betweenoneandfive
+				cB = middle
 		End Select
 
 		Return System.Drawing.Color.FromArgb(CType(cR * 255.0F, Integer), CType(cG * 255.0F, Integer), CType(cB * 255.0F, Integer))

@@ -198,7 +198,7 @@ Public Class Form_F1
         Else
             ' Picks the nearest power of two. 16384 \ 4096 = 4 gives 2, and 12288 gives log2(3) ≈
             ' 1.58, which rounds to 2.
-            SelectedIndex = Convert.ToInt32(Math.Log(CDbl(Me.Log_CheckSize \ 4096)) / Math.Log(2))
+            SelectedIndex = Convert.ToInt32(Math.Log(Me.Log_CheckSize \ 4096) / Math.Log(2))
         End If
         Me.Cmb_Size.SelectedIndex = SelectedIndex
         If Me.Log_LeaveCount <= 1 Then
@@ -214,7 +214,7 @@ Public Class Form_F1
         '## 色
         '##############################
         For Each Color In System.ComponentModel.TypeDescriptor.GetConverter(GetType(Color)).GetStandardValues
-            ColorName = CType(Color, Color).Name
+            ColorName = Color.Name
             Me.Cmb_Name.Items.Add(ColorName)
         Next
         '

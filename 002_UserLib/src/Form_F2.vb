@@ -97,14 +97,14 @@ Partial Public Class Form_F2
     ''' </summary>
     Private Sub Btn_Clip_Control()
 
-        Dim _ClipboardLooksLikeText As Boolean = False
+        Dim ClipboardHasText As Boolean = False
 
         If Clipboard.ContainsText = True Then
-            _ClipboardLooksLikeText = Not (String.IsNullOrEmpty(Clipboard.GetText().TrimStart(Nothing)))
+            ClipboardHasText = Not (String.IsNullOrEmpty(Clipboard.GetText().TrimStart(Nothing)))
         End If
 
-        If Btn_Clip.Enabled <> _ClipboardLooksLikeText Then
-            Btn_Clip.Enabled = _ClipboardLooksLikeText
+        If Btn_Clip.Enabled <> ClipboardHasText Then
+            Btn_Clip.Enabled = ClipboardHasText
         End If
 
     End Sub
@@ -354,15 +354,14 @@ Partial Public Class Form_F2
         Me.Width += (_TextWidth - Txt_AfterName.Width) 'Me.Widthで走らせる必要あり
         AddHandler Me.Resize, AddressOf Me_Resize 'ボタン処理動作中は幅を変化させない
 
-        ' Local that hides the field: the right edge of the screen holding the form.
-        Dim _MaxClientWidth As Integer = Screen.GetBounds(Me).Right
-        Dim ClientLeft As Integer = Me.Location.X
-        Dim ClientWidth As Integer = Me.Width + ClientLeft
+        Dim ScreenRight As Integer = Screen.GetBounds(Me).Right
+        Dim FormLeft As Integer = Me.Location.X
+        Dim FormRight As Integer = Me.Width + FormLeft
 
         ' Shifts the form left so its right edge stays on screen; left 1000, width 500, screen
         ' 1280 moves it to 780.
-        If ClientWidth > _MaxClientWidth Then
-            Me.Location = New Point(ClientLeft - (ClientWidth - _MaxClientWidth), Me.Location.Y)
+        If FormRight > ScreenRight Then
+            Me.Location = New Point(FormLeft - (FormRight - ScreenRight), Me.Location.Y)
         End If
         Txt_AfterName_Control()
         Txt_AfterName.Select()

@@ -186,10 +186,10 @@ Imports System.Windows.Forms
             Next
             sf.Dispose() : ig.Dispose() : ib.Dispose()
             sf = Nothing : ig = Nothing : ib = Nothing
-            Dim me_e As System.Text.Encoding = System.Text.Encoding.GetEncoding("EUC-JP")
+            Dim eucJp As System.Text.Encoding = System.Text.Encoding.GetEncoding("EUC-JP")
             ' When every character is one byte in EUC-JP, the margin is one less: row 4 gives 3,
             ' and row 0 gives -1 and so 0.
-            If Text.Length = me_e.GetByteCount(Text) Then ti = -(1 - ti)
+            If Text.Length = eucJp.GetByteCount(Text) Then ti = -(1 - ti)
             If ti >= 0 Then Return ti
         End If
         Return 0

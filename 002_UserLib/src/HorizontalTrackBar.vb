@@ -425,9 +425,9 @@ Public Class HorizontalTrackBar
 
         If _TickStyle <> TickStyle.None Then
             If _TickStyle = TickStyle.Both Then
-                myHeight += 10
+                myHeight += _ScaleHeight * 2
             Else
-                myHeight += 5
+                myHeight += _ScaleHeight
             End If
         End If
 
@@ -889,11 +889,11 @@ Public Class HorizontalTrackBar
         ' Static locals keep their values between calls. They are captured once per drag, when
         ' _onMouseMove first turns True, so size or range changes made mid-drag are not seen until
         ' the next drag.
-        Static tmp_maxData As Integer, tmp_Width As Integer, tmp_rightWidth As Integer, tmp_rPoint As Double
+        Static tmp_LastValue As Integer, tmp_Width As Integer, tmp_rightWidth As Integer, tmp_rPoint As Double
 
         If _onMouseMove = False Then
             _onMouseMove = True
-            tmp_maxData = _Value
+            tmp_LastValue = _Value
             tmp_Width = Me.Width - Padding.Horizontal - _Slider_Size(_SliderSize).Width
             ' tmp_rightWidth is the largest Left the thumb may take, so its right edge stays
             ' inside the right padding.
@@ -922,10 +922,10 @@ Public Class HorizontalTrackBar
         ' stays at that pixel and only snaps to the step position in MouseUp.
         _Value = _Minimum + Convert.ToInt32((tmp_X - Padding.Left) / tmp_rPoint)
 
-        ' tmp_maxData holds the last value reported, so ValueChanged fires once per step crossed
+        ' tmp_LastValue holds the last value reported, so ValueChanged fires once per step crossed
         ' rather than on every mouse move.
-        If tmp_maxData <> _Value Then
-            tmp_maxData = _Value
+        If tmp_LastValue <> _Value Then
+            tmp_LastValue = _Value
             RaiseEvent ValueChanged(Me, New EventArgs())
         End If
 

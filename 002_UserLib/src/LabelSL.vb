@@ -675,13 +675,13 @@ Public Class LabelSL
             Dim g As Graphics = System.Drawing.Graphics.FromImage(bmp)
             ' The background is read before drawing, so any pixel that differs from it afterwards
             ' is ink.
-            Dim listColor As Color = bmp.GetPixel(0, 0)
+            Dim blankColor As Color = bmp.GetPixel(0, 0)
 
             Dim sf As New StringFormat
             SetStringFormat(sf)
 
             g.DrawString(Me._DrawText, Me.Font, Brushes.White, New RectangleF(0, 0, w, h), sf)
-            Dim baseColor As Integer = listColor.ToArgb()
+            Dim baseColor As Integer = blankColor.ToArgb()
             Dim rw As Integer = -1
             Dim rh As Integer = -1
             For hh As Integer = 0 To h - 1
@@ -740,13 +740,13 @@ Public Class LabelSL
         Dim bmp As New Bitmap(w, h)
 
         Dim g As Graphics = System.Drawing.Graphics.FromImage(bmp)
-        Dim listColor As Color = bmp.GetPixel(0, 0)
+        Dim blankColor As Color = bmp.GetPixel(0, 0)
 
         Dim sf As New StringFormat()
         SetStringFormat(sf, True)
 
         g.DrawString(Me._DrawText, Me.Font, Brushes.White, New RectangleF(0, 0, w, h), sf)
-        Dim baseColor As Integer = listColor.ToArgb()
+        Dim baseColor As Integer = blankColor.ToArgb()
         Dim rangeW0 As Integer = -1
         Dim rangeW1 As Integer = -1
         For ww As Integer = 0 To w - 1

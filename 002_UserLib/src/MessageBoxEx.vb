@@ -444,14 +444,14 @@ Public Class MessageBoxEx
 #Region "構築"
     Private Sub Form_Build(ByVal Owner As IWin32Window)
         Me.SuspendLayout()
-        If Not [Enum].IsDefined(GetType(Buttons), _btn) Then _btn = 0
-        ' An undefined icon value becomes 0 (None), which shows no icon and plays the default beep
+        If Not [Enum].IsDefined(GetType(Buttons), _btn) Then _btn = Buttons.OK
+        ' An undefined icon value becomes None, which shows no icon and plays the default beep
         ' when snd is True.
-        If Not [Enum].IsDefined(GetType(MessageBoxIcon), _icn) Then _icn = 0
-        If Not [Enum].IsDefined(GetType(MessageBoxDefaultButton), _def) Then _def = 0
+        If Not [Enum].IsDefined(GetType(MessageBoxIcon), _icn) Then _icn = MessageBoxIcon.None
+        If Not [Enum].IsDefined(GetType(MessageBoxDefaultButton), _def) Then _def = MessageBoxDefaultButton.Button1
         ' Values with low bits 3 (3, 7, 11, 15) are not defined and fall back to Left. They never
         ' reach the TextAlign formula, which would give 128.
-        If Not [Enum].IsDefined(GetType(Align), _alg) Then _alg = 0
+        If Not [Enum].IsDefined(GetType(Align), _alg) Then _alg = Align.Left
         Me.Visible = False
         Me.Text = _cap
         Me.Font = SystemFonts.MessageBoxFont
@@ -493,9 +493,9 @@ Public Class MessageBoxEx
                 If _snd Then System.Media.SystemSounds.Asterisk.Play()
         End Select
         '中央寄せボタン
-        Dim _CenterButton As Boolean = (_btn >= 8)
+        Dim CenterButton As Boolean = (_btn >= Buttons.CenterOK)
         ' Buttons 8 to 15 repeat 0 to 7 with centring, so Mod 8 picks the button set and
-        ' _CenterButton carries the centring.
+        ' CenterButton carries the centring.
         Select Case _btn Mod 8
             '[OK]
             Case Buttons.OK
@@ -719,7 +719,7 @@ Public Class MessageBoxEx
             Me.Lbl_icon.Padding = New Padding(14, 14, 0, 0)
             Me.Lbl_text.Padding = New Padding(56, 16, 16, 16)
             Me.Lbl_icon.Visible = True
-            If _CenterButton Then
+            If CenterButton Then
                 UpperWidth = ButtonsWidth + (_LowerBothWidth * 2)
             Else
                 ' Right-aligned buttons get the icon column width (56) as left margin so they

@@ -197,7 +197,7 @@ Imports System.Drawing.Drawing2D
         Dim tc As TabControl = DirectCast(sender, TabControl)
         Dim bounds As Rectangle = e.Bounds
         Dim x As Integer = bounds.X, y As Integer = bounds.Y, w As Integer = bounds.Width, h As Integer = bounds.Height
-        Dim bline As Rectangle, br1 As Rectangle, ee As Rectangle
+        Dim bline As Rectangle, br1 As Rectangle, textRect As Rectangle
         Dim cl As Color, isline As Boolean
         Dim cb As New ColorBlend
         Dim b1 As LinearGradientBrush, lgm As LinearGradientMode, b2 As Brush, sf As StringFormat, first As Boolean, pn As Pen
@@ -245,38 +245,38 @@ Imports System.Drawing.Drawing2D
                     Case TabAlignment.Top
                         bline = New Rectangle(x + 4, y + 2, w - 7, h - 3)
                         br1 = New Rectangle(x + 5, y + 3, w - 9, h - 4)
-                        ee = New Rectangle(x + 1, y + 3, w, h)
+                        textRect = New Rectangle(x + 1, y + 3, w, h)
                     Case TabAlignment.Bottom
                         bline = New Rectangle(x + 4, y, w - 7, h - 3)
                         br1 = New Rectangle(x + 5, y, w - 9, h - 4)
-                        ee = New Rectangle(x + 1, y, w, h)
+                        textRect = New Rectangle(x + 1, y, w, h)
                     Case TabAlignment.Left
                         bline = New Rectangle(x + 2, y + 4, w - 3, h - 7)
                         br1 = New Rectangle(x + 3, y + 5, w - 4, h - 9)
-                        ee = New Rectangle(x - 1, y, w, h)
+                        textRect = New Rectangle(x - 1, y, w, h)
                     Case TabAlignment.Right
                         bline = New Rectangle(x, y + 4, w - 3, h - 7)
                         br1 = New Rectangle(x, y + 5, w - 4, h - 9)
-                        ee = New Rectangle(x - 4, y, w, h)
+                        textRect = New Rectangle(x - 4, y, w, h)
                 End Select
             Else
                 Select Case Me.Alignment
                     Case TabAlignment.Top
                         bline = New Rectangle(x + 2, y + 2, w - 5, h - 3)
                         br1 = New Rectangle(x + 3, y + 3, w - 7, h - 4)
-                        ee = New Rectangle(x, y + 3, w, h)
+                        textRect = New Rectangle(x, y + 3, w, h)
                     Case TabAlignment.Bottom
                         bline = New Rectangle(x + 2, y, w - 5, h - 3)
                         br1 = New Rectangle(x + 3, y, w - 7, h - 4)
-                        ee = New Rectangle(x, y, w, h)
+                        textRect = New Rectangle(x, y, w, h)
                     Case TabAlignment.Left
                         bline = New Rectangle(x + 2, y + 2, w - 3, h - 5)
                         br1 = New Rectangle(x + 3, y + 3, w - 4, h - 7)
-                        ee = New Rectangle(x - 1, y, w, h)
+                        textRect = New Rectangle(x - 1, y, w, h)
                     Case TabAlignment.Right
                         bline = New Rectangle(x, y + 2, w - 3, h - 5)
                         br1 = New Rectangle(x, y + 3, w - 4, h - 7)
-                        ee = New Rectangle(x - 4, y, w, h)
+                        textRect = New Rectangle(x - 4, y, w, h)
                 End Select
             End If
 
@@ -295,7 +295,7 @@ Imports System.Drawing.Drawing2D
                         If x + w >= Me.Width Then
                             bline.Width -= 2
                             br1.Width -= 2
-                            ee.X -= 1
+                            textRect.X -= 1
                         End If
                     End If
                 Else
@@ -308,7 +308,7 @@ Imports System.Drawing.Drawing2D
                         If y + h >= Me.Height Then
                             bline.Height -= 2
                             br1.Height -= 2
-                            ee.Y -= 1
+                            textRect.Y -= 1
                         End If
                     End If
                 End If
@@ -328,16 +328,16 @@ Imports System.Drawing.Drawing2D
             Select Case Me.Alignment
                 Case TabAlignment.Top
                     br1 = New Rectangle(x, y + 2, w - 1, h - 1)
-                    ee = New Rectangle(x, y + 3, w, h)
+                    textRect = New Rectangle(x, y + 3, w, h)
                 Case TabAlignment.Bottom
                     br1 = New Rectangle(x, y - 1, w - 1, h - 1)
-                    ee = New Rectangle(x, y, w, h)
+                    textRect = New Rectangle(x, y, w, h)
                 Case TabAlignment.Left
                     br1 = New Rectangle(x + 2, y, w - 1, h - 1)
-                    ee = New Rectangle(x - 1, y - 1, w, h)
+                    textRect = New Rectangle(x - 1, y - 1, w, h)
                 Case TabAlignment.Right
                     br1 = New Rectangle(x - 1, y, w - 2, h - 1)
-                    ee = New Rectangle(x - 4, y - 1, w, h)
+                    textRect = New Rectangle(x - 4, y - 1, w, h)
             End Select
             isline = True
 
@@ -394,7 +394,7 @@ Imports System.Drawing.Drawing2D
         Else
             b2 = New SolidBrush(SystemColors.ControlText)
         End If
-        e.Graphics.DrawString(tc.TabPages(e.Index).Text.Trim, e.Font, b2, ee, sf)
+        e.Graphics.DrawString(tc.TabPages(e.Index).Text.Trim, e.Font, b2, textRect, sf)
 
         b2.Dispose()
         sf.Dispose()

@@ -150,7 +150,7 @@ Public Class WinMessage
     ''' <returns>true:CheckKeyが押されました。</returns>
     ''' <remarks></remarks>
     Public Shared Function KeyCheck(ByVal Frm As IWin32Window, ByVal CheckKey As System.Windows.Forms.Keys) As Boolean
-        Dim Bumper As Boolean
+        Dim KeyFound As Boolean
         Dim objMSG As New MSG
         ' Every keyboard message for the window is removed, whether it matches or not, and key-up
         ' messages count too. wParam is compared with the whole Keys value, so a key combined with
@@ -158,11 +158,11 @@ Public Class WinMessage
         While (PeekMessage(objMSG, Frm.Handle, WM_KEYFIRST, WM_KEYLAST, PM_REMOVE) = True)
 
             If (objMSG.wParam = CInt(CheckKey)) Then
-                Bumper = True
+                KeyFound = True
             End If
 
         End While
-        Return Bumper
+        Return KeyFound
     End Function
 
 End Class

@@ -402,16 +402,14 @@ Public Class ListViewEx
                 If _DefaultMeasureText <= _PossibleWidth Then
                     _DrawStringWidth = _DefaultMeasureText
                 Else
-                    '-- Width を超える場合場合 --'
+                    '-- Width を超える場合 --'
                     If _LabelDrawingMode = ListViewEx.DrawMode.Detail Then
-                        Dim vw As Int32 = h * 2
                         ' Grows the label one character at a time until its ink width with "..."
                         ' reaches the space left. Every step renders a bitmap.
                         For i As Int32 = 1 To text.Length
                             Dim subText As String = text.Substring(0, i)
                             Dim resultW As Int32 = GetMeasureTextWidth(subText + _EllipsisTxt, Me.Font)
                             If resultW < _PossibleWidth Then
-                                vw = vw + h
                                 _DrawStringWidth = resultW
                             Else
                                 _DrawStringWidth = _PossibleWidth
