@@ -4,26 +4,16 @@ Imports System.Drawing.Drawing2D
 Public Class LabelEx
     Inherits Label
 
-    Private _
-        _LabelColor As Color
-    Private _
-        _HoverColor As Color = SystemColors.Highlight
-    Private _
-        _HoverEffect As Boolean
-    Private _
-        _AllowClipboard As Boolean
-    Private _
-        _BorderStyle As BorderStyle
-    Private _
-        _onCreate As Boolean
-    Private _
-        _onMouse As Boolean
-    Private _
-        _EventCancel As Boolean
-    Private _
-        _DefaultColor As Boolean
-    Private _
-        _PushClipBoardText As String
+    Private _LabelColor As Color
+    Private _HoverColor As Color = SystemColors.Highlight
+    Private _HoverEffect As Boolean
+    Private _AllowClipboard As Boolean
+    Private _BorderStyle As BorderStyle
+    Private _onCreate As Boolean
+    Private _onMouse As Boolean
+    Private _EventCancel As Boolean
+    Private _DefaultColor As Boolean
+    Private _PushClipBoardText As String
 
     <System.ComponentModel.Description("ダブルクリック時のクリップボードへのコピーを許可するかを決定します。")> _
     <System.ComponentModel.Category("動作")> _
@@ -122,15 +112,15 @@ Public Class LabelEx
     ''' it uses (1,0,8,1), (0,1,10,3) and (1,4,8,1).
     ''' </summary>
     Private Sub SetRegion()
-        Dim left As Integer = Me.Width
-        Dim top As Integer = Me.Height
-        Dim GraphicsPath As New GraphicsPath
-        GraphicsPath.AddRectangle(New Rectangle(1, 0, left - 2, 1))
-        GraphicsPath.AddRectangle(New Rectangle(0, 1, left, top - 2))
-        GraphicsPath.AddRectangle(New Rectangle(1, top - 1, left - 2, 1))
-        Me.Region = New Region(GraphicsPath)
-        GraphicsPath.Dispose()
-        GraphicsPath = Nothing
+        Dim regionWidth As Integer = Me.Width
+        Dim regionHeight As Integer = Me.Height
+        Dim path As New GraphicsPath
+        path.AddRectangle(New Rectangle(1, 0, regionWidth - 2, 1))
+        path.AddRectangle(New Rectangle(0, 1, regionWidth, regionHeight - 2))
+        path.AddRectangle(New Rectangle(1, regionHeight - 1, regionWidth - 2, 1))
+        Me.Region = New Region(path)
+        path.Dispose()
+        path = Nothing
     End Sub
     Protected Overrides Sub OnCreateControl()
         If Me._onCreate Then
@@ -155,7 +145,7 @@ Public Class LabelEx
         pen = New Pen(SystemColors.ControlDark)
         ' FixedSingle draws every edge in ControlDark. Fixed3D draws the bottom and right edges in
         ' ControlLightLight.
-        If (Me.BorderStyle <> 0) Then
+        If (Me.BorderStyle <> BorderStyle.None) Then
             e.Graphics.DrawLines(pen, New Point() {New Point(0, bottom - 1), New Point(0, 1), New Point(1, 1), New Point(1, 0), New Point(right - 1, 0)})
             If (Me.BorderStyle = BorderStyle.Fixed3D) Then
                 pen.Dispose()
@@ -172,7 +162,7 @@ Public Class LabelEx
     ''' writes made by the hover code. The colour the user set becomes the one restored when the
     ''' mouse leaves.
     ''' </summary>
-    Private Sub Me_ForeColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyClass.ForeColorChanged
+    Private Sub Me_ForeColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.ForeColorChanged
         If Me._EventCancel Then Exit Sub
         If Not Me._onCreate Then Exit Sub
         Me._EventCancel = True
@@ -196,7 +186,7 @@ Public Class LabelEx
         Me._EventCancel = False
     End Sub
 
-    Private Sub Me_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyClass.EnabledChanged
+    Private Sub Me_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.EnabledChanged
         If Not Me._HoverEffect Then Exit Sub
         Me._EventCancel = True
         If Me.Enabled Then
@@ -221,7 +211,7 @@ Public Class LabelEx
         SetRegion()
     End Sub
 
-    Private Sub Me_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles MyClass.MouseEnter
+    Private Sub Me_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MouseEnter
         If Not Me._HoverEffect Then Exit Sub
         Me._onMouse = True
         Me._EventCancel = True
@@ -229,7 +219,7 @@ Public Class LabelEx
         Me._EventCancel = False
     End Sub
 
-    Private Sub Me_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles MyClass.MouseLeave
+    Private Sub Me_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MouseLeave
         If Not Me._HoverEffect Then Exit Sub
         Me._onMouse = False
         Me._EventCancel = True
@@ -245,12 +235,12 @@ Public Class LabelEx
     ''' With AllowClipboard off, the first click of a double-click saves the clipboard text so the
     ''' double-click handler can put it back.
     ''' </summary>
-    Private Sub Me_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MyClass.Click
+    Private Sub Me_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Click
         If Me._AllowClipboard Then Exit Sub
         _PushClipBoardText = Clipboard.GetText
     End Sub
 
-    Private Sub Me_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles MyClass.DoubleClick
+    Private Sub Me_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles Me.DoubleClick
         If Me._AllowClipboard Then
             ' Under visual styles the native label already copies its text on double-click, so
             ' this explicit copy only runs without them.
